@@ -1,0 +1,48 @@
+namespace LanreMex.Cyralia
+{
+    using System.Collections;
+
+    public class FilterEnumerator : IEnumerator
+    {
+        #region Fields
+
+        private IEnumerator NativeEnumerator = null;
+
+        #endregion
+
+        public FilterEnumerator(IEnumerator nativeEnumerator)
+        {
+            this.NativeEnumerator = nativeEnumerator;
+        }
+
+        #region IEnumerator
+
+        public object Current
+        {
+            get
+            {
+                Filter current = null;
+
+                object ret = this.NativeEnumerator.Current;
+                if (ret != null)
+                {
+                    // A new wrapper is made on each read. Null native entries come back as null.
+                    current = new Filter(ret);
+                }
+
+                return current;
+            }
+        }
+
+        public bool MoveNext()
+        {
+            return this.NativeEnumerator.MoveNext();
+        }
+
+        public void Reset()
+        {
+            this.NativeEnumerator.Reset();
+        }
+        #endregion
+    }
+}

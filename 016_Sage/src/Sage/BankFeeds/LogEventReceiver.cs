@@ -1,0 +1,8 @@
+using Sage.BankFeeds.Client.Common;
+
+namespace Sage.BankFeeds
+{
+    internal class LogEventReceiver
+    {
+    }
+}
