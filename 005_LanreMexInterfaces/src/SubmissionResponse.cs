@@ -34,6 +34,8 @@ namespace LanreMex.Interfaces
             Successful = 0,
             Failed = 1,
             Cancelled = 2,
+            Duplicate = 3,
+            Pending = 4,
             Unknown = 9999
         }
     }

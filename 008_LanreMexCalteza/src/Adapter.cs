@@ -184,7 +184,7 @@ namespace LanreMex.Calteza
             String resultString = "";
             switch (submissionResponse.OnlineSubmissionStatus)
             {
-                case SubmissionResponse.Status.Completed:
+                case SubmissionResponse.Status.Successful:
                     resultString = String.Format("Successful Submission\n\n{0}\n{1}\n{2}\n{3}", "ChargeRefNumber:" + submissionResponse.ChargeRefNumber,
                         "FormBundleNumber:" + submissionResponse.FormBundleNumber,
                         "PaymentIndicator:" + submissionResponse.PaymentIndicator,
@@ -196,7 +196,7 @@ namespace LanreMex.Calteza
                     resultString = "Submission Cancelled.";
                     break;
 
-                case SubmissionResponse.Status.Failure:
+                case SubmissionResponse.Status.Failed:
                     resultString = "Submission Failed.";
                     break;
             }

@@ -412,7 +412,7 @@ namespace LanreMex.Cyralia
 
                 switch (submissionResponse.OnlineSubmissionStatus)
                 {
-                    case SubmissionResponse.Status.SubmissionSucceeded:
+                    case SubmissionResponse.Status.Successful:
                         // Status 0 means success, which is the value GetCompanyVATPeriods reads as
                         // submitted.
                         taxAccountPeriod.OnlineSubmissionStatus = 0;
@@ -421,8 +421,8 @@ namespace LanreMex.Cyralia
                         taxAccountPeriod.PaymentIndicator = submissionResponse.PaymentIndicator;
                         taxAccountPeriod.ProcessingDateTime = submissionResponse.ProcessingDateTime;
                         break;
-                    case SubmissionResponse.Status.SubmissionFailed:
-                    case SubmissionResponse.Status.SubmissionUndefined:
+                    case SubmissionResponse.Status.Failed:
+                    case SubmissionResponse.Status.Unknown:
                         taxAccountPeriod.OnlineSubmissionStatus = 1;
                         break;
                 }

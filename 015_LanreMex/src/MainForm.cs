@@ -474,10 +474,10 @@ namespace LanreMex
             foreach (DataGridViewRow row in selectedCompaniesDataGridView.Rows)
             {
                 var companyVATReturn = row.DataBoundItem as CompanyVATReturn;
-                // The object casts make this a reference comparison of the two Identifier values,
-                // not a call to any Equals override. The loop does not break, so the message is
+                // The Identifier values are compared with Equals, so a reloaded company list still
+                // matches. The loop does not break, so the message is
                 // shown once per matching row.
-                if (companyVATReturn != null && (object)companyVATReturn.AvailableCompany.Identifier == (object)availableCompany.Identifier)
+                if (companyVATReturn != null && Equals(companyVATReturn.AvailableCompany.Identifier, availableCompany.Identifier))
                 {
                     validated = false;
                     MessageBox.Show("You can't add this as it has already been added to the list of selected companies.\n\nPlease choose a different company.", APPLICATION_NAME, MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1);
@@ -519,7 +519,7 @@ namespace LanreMex
                     // only on SUCCESS, so a failed return stays on screen to be sent again.
                     GoogleAnalyticsHelper.LogToAnalytics(response, CombinedVATReturn.CompanyVATReturns, CustomerEntitlement);
 
-                    if (SubmissionResponse.Status.SUCCESS.Equals(response.OnlineSubmissionStatus))
+                    if (SubmissionResponse.Status.Successful.Equals(response.OnlineSubmissionStatus))
                     {
                         ClearFormAfterSave();
                     }

@@ -296,7 +296,7 @@ namespace LanreMex.X3.framework
             string retourMj = "500";
                 switch (submissionRespons.OnlineSubmissionStatus)
                 {
-                    case SubmissionResponse.Status.Success :
+                    case SubmissionResponse.Status.Successful :
                         retourMj = "";
                         break;
                     case SubmissionResponse.Status.Duplicate:
