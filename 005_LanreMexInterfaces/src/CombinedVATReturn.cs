@@ -155,6 +155,10 @@ namespace LanreMex.Interfaces
             if (_companyVATReturns.Contains(vatReturn))
             {
                 _companyVATReturns.Remove(vatReturn);
+                if (_companyVATReturns.Count == 0)
+                {
+                    ResetValues();
+                }
                 CalculateValues();
             }
         }
