@@ -98,6 +98,8 @@ namespace Sage.Accounts
             {
                 cachedFromDate = fromDate;
                 cachedToDate = toDate;
+                cachedSortInformation.Name = sortInformation.Name;
+                cachedSortInformation.SortOrder = sortInformation.SortOrder;
 
                 RefreshCache();
             }

@@ -9,6 +9,18 @@ namespace msclr.interop
     {
         private unsafe sbyte* _ptr;
 
+        public unsafe NativeBufferHandle(sbyte** _to_object, string _from_object)
+        {
+            if (_from_object != null)
+            {
+                byte[] bytes = System.Text.Encoding.Default.GetBytes(_from_object);
+                _ptr = (sbyte*)NativeMethods.NewArray(bytes.Length + 1);
+                Marshal.Copy(bytes, 0, (IntPtr)_ptr, bytes.Length);
+                _ptr[bytes.Length] = 0;
+            }
+            *_to_object = _ptr;
+        }
+
         private unsafe void FreeBuffer()
         {
             NativeMethods.DeleteArray((void*)_ptr);

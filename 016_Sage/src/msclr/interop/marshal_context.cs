@@ -12,7 +12,7 @@ namespace msclr.interop
         public static bool _Needs_Context = true;
     }
 
-    internal class marshal_context : IDisposable
+    internal partial class marshal_context : IDisposable
     {
         internal readonly LinkedList<object> _clean_up_list = new LinkedList<object>();
 
