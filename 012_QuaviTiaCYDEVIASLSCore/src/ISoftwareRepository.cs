@@ -16,6 +16,8 @@ namespace QuaviTia.CYDEVIA.SLS.Core
         /// </summary>
         bool ValidateSignedDocuments(string customerID, out ISLSEntitlement entitlement, out List<ISLSSoftwareInstallation> installations, out Error error);
         bool ValidateEntitlement(string customerID, out ISLSEntitlement entitlement, out Error error);
+        bool CreateOrRefreshInstallations(string customerID, out Error error, bool forceRefresh = false);
+        bool ValidateInstallations(string customerID, out List<ISLSSoftwareInstallation> installations, out Error error);
 
         /// <summary>
         /// Entitlement and installations are passed by ref because registering may replace them

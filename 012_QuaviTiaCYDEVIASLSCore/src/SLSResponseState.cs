@@ -1,12 +1,12 @@
 namespace QuaviTia.CYDEVIA.SLS.Core
 {
     /// <summary>
-    /// Success is zero; PartialSuccess sits between full success and failure.
+    /// Success is zero; Warning sits between full success and Error.
     /// </summary>
     public enum SLSResponseState
     {
         Success = 0, 
-        PartialSuccess, 
-        Fail 
+        Warning, 
+        Error 
     }
 }

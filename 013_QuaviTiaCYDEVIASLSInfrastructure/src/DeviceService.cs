@@ -37,6 +37,11 @@ namespace QuaviTia.CYDEVIA.SLS.Infrastructure
         /// </summary>
         private const String WMI_UUID = "UUID";
 
+        /// <summary>
+        /// File holding the machine UUID on Unix-like systems
+        /// </summary>
+        private const String UNIX_MACHINE_ID_PATH = "/etc/machine-id";
+
 
         #region Public interface
 
@@ -217,6 +222,10 @@ namespace QuaviTia.CYDEVIA.SLS.Infrastructure
             _log.Debug(String.Format("Entering {0}", strMethName));
 
             String UUID = String.Empty;
+            // WMI exists only on Windows; elsewhere the system's machine UUID stands in for the
+            // computer system product UUID.
+            if (Environment.OSVersion.Platform == PlatformID.Unix)
+                return File.ReadAllText(UNIX_MACHINE_ID_PATH).Trim();
             using (ManagementClass mc = new ManagementClass(WMI_CLASS_PATH))
             {
                 ManagementObjectCollection moCollection = mc.GetInstances();

@@ -9,12 +9,29 @@ namespace QuaviTia.CYDEVIA.SLS.Infrastructure
       */
     internal static class NetworkDataInfo
     {
-        private const string URL_GOOGLE = "http://www.google.com";
+        // A setting may point the check at another address.
+        private static string URL_GOOGLE { get { return Environment.GetEnvironmentVariable("SLS_CONNECTIVITY_CHECK_URL") ?? "http://www.google.com"; } }
 
         [DllImport("wininet.dll", CharSet = CharSet.Auto)]
         private extern static bool InternetGetConnectedState(
              ref InternetConnectionState_e lpdwFlags,
             int dwReserved);
+
+        /// <summary>
+        /// WinINet's answer; without WinINet (not Windows) the state is taken as connected with no
+        /// flags, leaving the decision to the HTTP request.
+        /// </summary>
+        private static bool GetConnectedState(ref InternetConnectionState_e flags)
+        {
+            try
+            {
+                return InternetGetConnectedState(ref flags, 0);
+            }
+            catch (DllNotFoundException)
+            {
+                return true;
+            }
+        }
 
         [Flags]
         private enum InternetConnectionState_e : int
@@ -36,7 +53,7 @@ namespace QuaviTia.CYDEVIA.SLS.Infrastructure
         {
             InternetConnectionState_e flags = default(InternetConnectionState_e);
             // The flags are not inspected here; only the return value matters.
-            bool authenticated = InternetGetConnectedState(ref flags, 0);
+            bool authenticated = GetConnectedState(ref flags);
 
             if (authenticated)
             {
@@ -79,7 +96,7 @@ namespace QuaviTia.CYDEVIA.SLS.Infrastructure
             string proxyAddress = "N/A";
             InternetConnectionState_e flags = default(InternetConnectionState_e);
 
-            InternetGetConnectedState(ref flags, 0);
+            GetConnectedState(ref flags);
             if ((flags & InternetConnectionState_e.INTERNET_CONNECTION_PROXY) == InternetConnectionState_e.INTERNET_CONNECTION_PROXY)
             {
                 var proxy = WebRequest.GetSystemWebProxy();

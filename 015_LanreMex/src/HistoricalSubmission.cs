@@ -134,11 +134,11 @@ namespace LanreMex
                     var file = $"{WhenSubmittedString} {SubmissionIDString} *Response.xml";
                     var inputFileDirInfo = new DirectoryInfo(OriginalFileName);
                     // Go up the tree
-                    var submissionGuidDirectory = inputFileDirInfo.Parent.FullName.ToLower();
+                    var submissionGuidDirectory = inputFileDirInfo.Parent.FullName;
                     var files = Directory.GetFiles(submissionGuidDirectory, file, SearchOption.TopDirectoryOnly);
                     // First throws when no response file exists; that is logged, but unlike the
                     // other getters it leaves IsValid unchanged.
-                    var fileName = files.First();
+                    var fileName = Path.GetFileName(files.First());
                     // Remove everything but the status
                     fileName = fileName.ToLower()
                         .Replace(submissionGuidDirectory, string.Empty)

@@ -408,10 +408,12 @@ namespace LanreMex
 
         private void RefreshBindings()
         {
-            // Suspending and resuming the binding makes every bound control re-read its value from
-            // CombinedVATReturn. This picks up totals changed by AddVATReturn or RemoveVATReturn.
-            BindingContext[CombinedVATReturn].SuspendBinding();
-            BindingContext[CombinedVATReturn].ResumeBinding();
+            // Every bound control re-reads its value from CombinedVATReturn. This picks up totals
+            // changed by AddVATReturn or RemoveVATReturn.
+            foreach (Binding binding in BindingContext[CombinedVATReturn].Bindings)
+            {
+                binding.ReadValue();
+            }
         }
 
         private void AddRemoveWarningIndicatorsForSelectedCompanies()

@@ -1,0 +1,7 @@
+namespace QuaviTia.CYDEVIA.SLS.Core
+{
+    public interface IDeviceService
+    {
+        DeviceDescriptor GetDeviceDescriptor();
+    }
+}

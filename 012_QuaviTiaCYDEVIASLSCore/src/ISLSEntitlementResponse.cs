@@ -1,0 +1,7 @@
+namespace QuaviTia.CYDEVIA.SLS.Core
+{
+    public interface ISLSEntitlementResponse : ISLSResponse
+    {
+        ISLSEntitlement Entitlement { get; }
+    }
+}
