@@ -34,7 +34,7 @@ Public Sub New()
 End Sub
 
 '================================================================
-Public Property lUniqueID() As Integer
+Public Property lUniqueID() As Integer Implements IMTAPCRST.lUniqueID
     Get
         lUniqueID = oDBT.lUniqueID
     End Get
@@ -42,7 +42,7 @@ Public Property lUniqueID() As Integer
         oDBT.lUniqueID = Value
     End Set
 End Property
-Public Property sDescription() As String
+Public Property sDescription() As String Implements IMTAPCRST.sDescription
     Get
         sDescription = oDBT.sDescription
     End Get
@@ -221,7 +221,7 @@ Public Sub New()
 End Sub
 
 '================================================================
-Public Property lUniqueID() As Integer
+Public Property lUniqueID() As Integer Implements IMTAPCSTS.lUniqueID
     Get
         lUniqueID = oDBT.lUniqueID
     End Get
@@ -229,7 +229,7 @@ Public Property lUniqueID() As Integer
         oDBT.lUniqueID = Value
     End Set
 End Property
-Public Property sCode() As String
+Public Property sCode() As String Implements IMTAPCSTS.sCode
     Get
         sCode = oDBT.sCode
     End Get
@@ -237,7 +237,7 @@ Public Property sCode() As String
         oDBT.sCode = Value
     End Set
 End Property
-Public Property sDescription() As String
+Public Property sDescription() As String Implements IMTAPCSTS.sDescription
     Get
         sDescription = oDBT.sDescription
     End Get
@@ -245,7 +245,7 @@ Public Property sDescription() As String
         oDBT.sDescription = Value
     End Set
 End Property
-Public Property sDefault() As String
+Public Property sDefault() As String Implements IMTAPCSTS.sDefault
     Get
         sDefault = oDBT.sDefault
     End Get
@@ -253,7 +253,7 @@ Public Property sDefault() As String
         oDBT.sDefault = Value
     End Set
 End Property
-Public Property sAllowPostings() As String
+Public Property sAllowPostings() As String Implements IMTAPCSTS.sAllowPostings
     Get
         sAllowPostings = oDBT.sAllowPostings
     End Get
@@ -261,7 +261,7 @@ Public Property sAllowPostings() As String
         oDBT.sAllowPostings = Value
     End Set
 End Property
-Public Property sAllowDeletion() As String
+Public Property sAllowDeletion() As String Implements IMTAPCSTS.sAllowDeletion
     Get
         sAllowDeletion = oDBT.sAllowDeletion
     End Get
@@ -269,7 +269,7 @@ Public Property sAllowDeletion() As String
         oDBT.sAllowDeletion = Value
     End Set
 End Property
-Public Property sUnused() As String
+Public Property sUnused() As String Implements IMTAPCSTS.sUnused
     Get
         sUnused = oDBT.sUnused
     End Get
@@ -469,7 +469,7 @@ Public Sub New()
 End Sub
 
 '================================================================
-Public Property lUniqueID() As Integer
+Public Property lUniqueID() As Integer Implements IMTAPCTRN.lUniqueID
     Get
         lUniqueID = oDBT.lUniqueID
     End Get
@@ -477,7 +477,7 @@ Public Property lUniqueID() As Integer
         oDBT.lUniqueID = Value
     End Set
 End Property
-Public Property lProjectID() As Integer
+Public Property lProjectID() As Integer Implements IMTAPCTRN.lProjectID
     Get
         lProjectID = oDBT.lProjectID
     End Get
@@ -485,7 +485,7 @@ Public Property lProjectID() As Integer
         oDBT.lProjectID = Value
     End Set
 End Property
-Public Property lCostCodeID() As Integer
+Public Property lCostCodeID() As Integer Implements IMTAPCTRN.lCostCodeID
     Get
         lCostCodeID = oDBT.lCostCodeID
     End Get
@@ -493,7 +493,7 @@ Public Property lCostCodeID() As Integer
         oDBT.lCostCodeID = Value
     End Set
 End Property
-Public Property lBatchNo() As Integer
+Public Property lBatchNo() As Integer Implements IMTAPCTRN.lBatchNo
     Get
         lBatchNo = oDBT.lBatchNo
     End Get
@@ -505,7 +505,7 @@ End Property
 ''' The transaction date is held as an Integer, not a Date. Keys 1, 3, 4 and 5 take it in this
 ''' same Integer form as their second part.
 ''' </summary>
-Public Property dTrxDate() As Integer
+Public Property dTrxDate() As Integer Implements IMTAPCTRN.dTrxDate
     Get
         dTrxDate = oDBT.dTrxDate
     End Get
@@ -513,7 +513,7 @@ Public Property dTrxDate() As Integer
         oDBT.dTrxDate = Value
     End Set
 End Property
-Public Property sTrxSource() As String
+Public Property sTrxSource() As String Implements IMTAPCTRN.sTrxSource
     Get
         sTrxSource = oDBT.sTrxSource
     End Get
@@ -521,7 +521,7 @@ Public Property sTrxSource() As String
         oDBT.sTrxSource = Value
     End Set
 End Property
-Public Property sTrxType() As String
+Public Property sTrxType() As String Implements IMTAPCTRN.sTrxType
     Get
         sTrxType = oDBT.sTrxType
     End Get
@@ -529,7 +529,7 @@ Public Property sTrxType() As String
         oDBT.sTrxType = Value
     End Set
 End Property
-Public Property sTrxSubType() As String
+Public Property sTrxSubType() As String Implements IMTAPCTRN.sTrxSubType
     Get
         sTrxSubType = oDBT.sTrxSubType
     End Get
@@ -537,7 +537,7 @@ Public Property sTrxSubType() As String
         oDBT.sTrxSubType = Value
     End Set
 End Property
-Public Property XXXsReference() As String
+Public Property XXXsReference() As String Implements IMTAPCTRN.XXXsReference
     Get
         XXXsReference = oDBT.XXXsReference
     End Get
@@ -545,7 +545,7 @@ Public Property XXXsReference() As String
         oDBT.XXXsReference = Value
     End Set
 End Property
-Public Property sDescription() As String
+Public Property sDescription() As String Implements IMTAPCTRN.sDescription
     Get
         sDescription = oDBT.sDescription
     End Get
@@ -553,7 +553,7 @@ Public Property sDescription() As String
         oDBT.sDescription = Value
     End Set
 End Property
-Public Property lResourceID() As Integer
+Public Property lResourceID() As Integer Implements IMTAPCTRN.lResourceID
     Get
         lResourceID = oDBT.lResourceID
     End Get
@@ -561,7 +561,7 @@ Public Property lResourceID() As Integer
         oDBT.lResourceID = Value
     End Set
 End Property
-Public Property sngQuantity() As Single
+Public Property sngQuantity() As Single Implements IMTAPCTRN.sngQuantity
     Get
         sngQuantity = oDBT.sngQuantity
     End Get
@@ -575,7 +575,7 @@ End Property
 ''' or minus 922 trillion. For example, 12.3456 travels as 123456, and a value with more decimal
 ''' places or a larger magnitude cannot be carried exactly.
 ''' </summary>
-Public Property cRate() As <MarshalAs(UnmanagedType.Currency)> Decimal
+Public Property cRate() As <MarshalAs(UnmanagedType.Currency)> Decimal Implements IMTAPCTRN.cRate
     Get
         cRate = oDBT.cRate
     End Get
@@ -587,7 +587,7 @@ End Property
 ''' Marshalled as Currency like cRate: four decimal places and a range of about plus or minus
 ''' 922 trillion across COM.
 ''' </summary>
-Public Property cNetAmt() As <MarshalAs(UnmanagedType.Currency)> Decimal
+Public Property cNetAmt() As <MarshalAs(UnmanagedType.Currency)> Decimal Implements IMTAPCTRN.cNetAmt
     Get
         cNetAmt = oDBT.cNetAmt
     End Get
@@ -598,7 +598,7 @@ End Property
 ''' <summary>
 ''' Marshalled as Currency like cRate, with the same four-place limit.
 ''' </summary>
-Public Property cVATAmt() As <MarshalAs(UnmanagedType.Currency)> Decimal
+Public Property cVATAmt() As <MarshalAs(UnmanagedType.Currency)> Decimal Implements IMTAPCTRN.cVATAmt
     Get
         cVATAmt = oDBT.cVATAmt
     End Get
@@ -606,7 +606,7 @@ Public Property cVATAmt() As <MarshalAs(UnmanagedType.Currency)> Decimal
         oDBT.cVATAmt = Value
     End Set
 End Property
-Public Property lRevCodeID() As Integer
+Public Property lRevCodeID() As Integer Implements IMTAPCTRN.lRevCodeID
     Get
         lRevCodeID = oDBT.lRevCodeID
     End Get
@@ -614,7 +614,7 @@ Public Property lRevCodeID() As Integer
         oDBT.lRevCodeID = Value
     End Set
 End Property
-Public Property sTrxRef() As String
+Public Property sTrxRef() As String Implements IMTAPCTRN.sTrxRef
     Get
         sTrxRef = oDBT.sTrxRef
     End Get
@@ -622,7 +622,7 @@ Public Property sTrxRef() As String
         oDBT.sTrxRef = Value
     End Set
 End Property
-Public Property sUnused() As String
+Public Property sUnused() As String Implements IMTAPCTRN.sUnused
     Get
         sUnused = oDBT.sUnused
     End Get
@@ -864,7 +864,7 @@ Public Sub New()
 End Sub
 
 '================================================================
-Public Property sDCode() As String
+Public Property sDCode() As String Implements IMTAPDEL.sDCode
     Get
         sDCode = oDBT.sDCode
     End Get
@@ -872,7 +872,7 @@ Public Property sDCode() As String
         oDBT.sDCode = Value
     End Set
 End Property
-Public Property sSuppCode() As String
+Public Property sSuppCode() As String Implements IMTAPDEL.sSuppCode
     Get
         sSuppCode = oDBT.sSuppCode
     End Get
@@ -880,7 +880,7 @@ Public Property sSuppCode() As String
         oDBT.sSuppCode = Value
     End Set
 End Property
-Public Property sName() As String
+Public Property sName() As String Implements IMTAPDEL.sName
     Get
         sName = oDBT.sName
     End Get
@@ -899,7 +899,7 @@ Public Property sAddr(ByVal x As Integer) As String
         oDBT.sAddr(x) = Value
     End Set
 End Property
-Public Property sPostcode() As String
+Public Property sPostcode() As String Implements IMTAPDEL.sPostcode
     Get
         sPostcode = oDBT.sPostcode
     End Get
@@ -907,7 +907,7 @@ Public Property sPostcode() As String
         oDBT.sPostcode = Value
     End Set
 End Property
-Public Property sCountry() As String
+Public Property sCountry() As String Implements IMTAPDEL.sCountry
     Get
         sCountry = oDBT.sCountry
     End Get
@@ -915,7 +915,7 @@ Public Property sCountry() As String
         oDBT.sCountry = Value
     End Set
 End Property
-Public Property sContact() As String
+Public Property sContact() As String Implements IMTAPDEL.sContact
     Get
         sContact = oDBT.sContact
     End Get
@@ -923,7 +923,7 @@ Public Property sContact() As String
         oDBT.sContact = Value
     End Set
 End Property
-Public Property sEmail() As String
+Public Property sEmail() As String Implements IMTAPDEL.sEmail
     Get
         sEmail = oDBT.sEmail
     End Get
@@ -931,7 +931,7 @@ Public Property sEmail() As String
         oDBT.sEmail = Value
     End Set
 End Property
-Public Property stel() As String
+Public Property stel() As String Implements IMTAPDEL.stel
     Get
         stel = oDBT.stel
     End Get
@@ -939,7 +939,7 @@ Public Property stel() As String
         oDBT.stel = Value
     End Set
 End Property
-Public Property sFax() As String
+Public Property sFax() As String Implements IMTAPDEL.sFax
     Get
         sFax = oDBT.sFax
     End Get
@@ -947,7 +947,7 @@ Public Property sFax() As String
         oDBT.sFax = Value
     End Set
 End Property
-Public Property sECCode() As String
+Public Property sECCode() As String Implements IMTAPDEL.sECCode
     Get
         sECCode = oDBT.sECCode
     End Get
@@ -955,7 +955,7 @@ Public Property sECCode() As String
         oDBT.sECCode = Value
     End Set
 End Property
-Public Property dFirstUsed() As Integer
+Public Property dFirstUsed() As Integer Implements IMTAPDEL.dFirstUsed
     Get
         dFirstUsed = oDBT.dFirstUsed
     End Get
@@ -963,7 +963,7 @@ Public Property dFirstUsed() As Integer
         oDBT.dFirstUsed = Value
     End Set
 End Property
-Public Property dLastUsed() As Integer
+Public Property dLastUsed() As Integer Implements IMTAPDEL.dLastUsed
     Get
         dLastUsed = oDBT.dLastUsed
     End Get
@@ -971,7 +971,7 @@ Public Property dLastUsed() As Integer
         oDBT.dLastUsed = Value
     End Set
 End Property
-Public Property lTimesUsed() As Integer
+Public Property lTimesUsed() As Integer Implements IMTAPDEL.lTimesUsed
     Get
         lTimesUsed = oDBT.lTimesUsed
     End Get
@@ -979,7 +979,7 @@ Public Property lTimesUsed() As Integer
         oDBT.lTimesUsed = Value
     End Set
 End Property
-Public Property sType() As String
+Public Property sType() As String Implements IMTAPDEL.sType
     Get
         sType = oDBT.sType
     End Get
@@ -987,7 +987,7 @@ Public Property sType() As String
         oDBT.sType = Value
     End Set
 End Property
-Public Property sISDelTerms() As String
+Public Property sISDelTerms() As String Implements IMTAPDEL.sISDelTerms
     Get
         sISDelTerms = oDBT.sISDelTerms
     End Get
@@ -995,7 +995,7 @@ Public Property sISDelTerms() As String
         oDBT.sISDelTerms = Value
     End Set
 End Property
-Public Property iISDelMode() As Short
+Public Property iISDelMode() As Short Implements IMTAPDEL.iISDelMode
     Get
         iISDelMode = oDBT.iISDelMode
     End Get
@@ -1003,7 +1003,7 @@ Public Property iISDelMode() As Short
         oDBT.iISDelMode = Value
     End Set
 End Property
-Public Property lUniqueID() As Integer
+Public Property lUniqueID() As Integer Implements IMTAPDEL.lUniqueID
     Get
         lUniqueID = oDBT.lUniqueID
     End Get
@@ -1177,7 +1177,7 @@ Public Sub New()
 End Sub
 
 '================================================================
-Public Property sPLCode() As String
+Public Property sPLCode() As String Implements IMTAPLTOP.sPLCode
     Get
         sPLCode = oDBT.sPLCode
     End Get
@@ -1189,7 +1189,7 @@ End Property
 ''' Marshalled as Currency across COM: four decimal places and a range of about plus or minus
 ''' 922 trillion. For example, 150.25 travels as 1502500.
 ''' </summary>
-Public Property cOSBal() As <MarshalAs(UnmanagedType.Currency)> Decimal
+Public Property cOSBal() As <MarshalAs(UnmanagedType.Currency)> Decimal Implements IMTAPLTOP.cOSBal
     Get
         cOSBal = oDBT.cOSBal
     End Get
@@ -1200,7 +1200,7 @@ End Property
 ''' <summary>
 ''' Marshalled as Currency like cOSBal, with the same four-place limit.
 ''' </summary>
-Public Property cYTDPurch() As <MarshalAs(UnmanagedType.Currency)> Decimal
+Public Property cYTDPurch() As <MarshalAs(UnmanagedType.Currency)> Decimal Implements IMTAPLTOP.cYTDPurch
     Get
         cYTDPurch = oDBT.cYTDPurch
     End Get
@@ -1211,7 +1211,7 @@ End Property
 ''' <summary>
 ''' Marshalled as Currency like cOSBal, with the same four-place limit.
 ''' </summary>
-Public Property cLifetimePurch() As <MarshalAs(UnmanagedType.Currency)> Decimal
+Public Property cLifetimePurch() As <MarshalAs(UnmanagedType.Currency)> Decimal Implements IMTAPLTOP.cLifetimePurch
     Get
         cLifetimePurch = oDBT.cLifetimePurch
     End Get
@@ -1219,7 +1219,7 @@ Public Property cLifetimePurch() As <MarshalAs(UnmanagedType.Currency)> Decimal
         oDBT.cLifetimePurch = Value
     End Set
 End Property
-Public Property sUnused() As String
+Public Property sUnused() As String Implements IMTAPLTOP.sUnused
     Get
         sUnused = oDBT.sUnused
     End Get

@@ -10,6 +10,7 @@ Public Interface IMTANAM
     Property sSLCode() As String
     Property sPLCode() As String
     Property sName() As String
+    Property sAddr(x As Integer) As String
     Property sSLPostCode() As String
     Property sPLPostCode() As String
     Property sCountry() As String

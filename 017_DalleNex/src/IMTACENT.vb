@@ -8,6 +8,7 @@ Public Interface IMTACENT
 
 #Region "Record Interface"
   Property sName As String
+  Property sAddr(ByVal x As Integer) As String
   Property sPostcode As String
   Property sCountry As String
   Property sTelNo As String

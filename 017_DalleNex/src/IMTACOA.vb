@@ -20,6 +20,7 @@ Public Interface IMTACOA
     ''' cannot be copied to or from them directly.
     ''' </summary>
     Property dtLastUpdate() As Double
+    Property cAmt(ByVal Year As Integer, ByVal Period As Integer) As <MarshalAs(UnmanagedType.Currency)> Decimal
     ''' <summary>
     ''' These four amounts are indexed by year and period, so an account holds one value of each per
     ''' pair. Both indexes are required to read or write one.

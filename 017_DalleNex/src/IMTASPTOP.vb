@@ -34,7 +34,7 @@ Public Interface IMTASPTOP
 
     Function ReIndex() As Boolean
 
-    Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As MELLENIA.Common.Data.BTR.btrOpen = MELLENIA.Common.Data.BTR.btrOpen.Normal, Optional ByVal TrxID As MELLENIA.Common.Data.BTR.eTrxIDs = MELLENIA.Common.Data.BTR.eTrxIDs.eTrxNone) As Boolean
+    Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As btrOpen = btrOpen.Normal, Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean
 
     Function Close() As Boolean
 
@@ -76,21 +76,21 @@ Public Interface IMTASPTOP
     ''' LockType defaults to btrLock.None on every Find method, so a lock is requested only when
     ''' one is passed.
     ''' </summary>
-    Function FindExact(Optional ByVal LockType As MELLENIA.Common.Data.BTR.btrLock = MELLENIA.Common.Data.BTR.btrLock.None) As Boolean
+    Function FindExact(Optional ByVal LockType As btrLock = btrLock.None) As Boolean
 
-    Function FindLessOrEqual(Optional ByVal LockType As MELLENIA.Common.Data.BTR.btrLock = MELLENIA.Common.Data.BTR.btrLock.None) As Boolean
+    Function FindLessOrEqual(Optional ByVal LockType As btrLock = btrLock.None) As Boolean
 
-    Function FindLessThan(Optional ByVal LockType As MELLENIA.Common.Data.BTR.btrLock = MELLENIA.Common.Data.BTR.btrLock.None) As Boolean
+    Function FindLessThan(Optional ByVal LockType As btrLock = btrLock.None) As Boolean
 
-    Function FindLast(Optional ByVal LockType As MELLENIA.Common.Data.BTR.btrLock = MELLENIA.Common.Data.BTR.btrLock.None) As Boolean
+    Function FindLast(Optional ByVal LockType As btrLock = btrLock.None) As Boolean
 
-    Function FindPrevious(Optional ByVal LockType As MELLENIA.Common.Data.BTR.btrLock = MELLENIA.Common.Data.BTR.btrLock.None) As Boolean
+    Function FindPrevious(Optional ByVal LockType As btrLock = btrLock.None) As Boolean
 
-    Function FindNext(Optional ByVal LockType As MELLENIA.Common.Data.BTR.btrLock = MELLENIA.Common.Data.BTR.btrLock.None) As Boolean
+    Function FindNext(Optional ByVal LockType As btrLock = btrLock.None) As Boolean
 
-    Function FindFirst(Optional ByVal LockType As MELLENIA.Common.Data.BTR.btrLock = MELLENIA.Common.Data.BTR.btrLock.None) As Boolean
+    Function FindFirst(Optional ByVal LockType As btrLock = btrLock.None) As Boolean
 
-    Function FindNearest(Optional ByVal LockType As MELLENIA.Common.Data.BTR.btrLock = MELLENIA.Common.Data.BTR.btrLock.None) As Boolean
+    Function FindNearest(Optional ByVal LockType As btrLock = btrLock.None) As Boolean
 
     Function Update() As Boolean
 

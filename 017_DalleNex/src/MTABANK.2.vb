@@ -95,6 +95,7 @@ Public Interface IMTABANK
     Property sBACSNum() As String
     Property sAccountName() As String
     Property sBankName() As String
+    Property sAddress(ByVal x As Integer) As String
     Property sPostcode() As String
     Property sContact() As String
     Property sTelNo() As String

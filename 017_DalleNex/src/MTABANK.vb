@@ -461,7 +461,7 @@ Public Class MTABANK
     ''' Accepts any MTABANK, including this one. The source's definition goes through its Clone
     ''' before the base receives it.
     ''' </summary>
-    Public Function InsertFromSimilarTable(ByVal Table As MTABANK) As Boolean
+    Public Function InsertFromSimilarTable(ByVal Table As MTABANK) As Boolean Implements IMTABANK.InsertFromSimilarTable
         ' The load comes first, and then Insert writes what the base holds. Only Insert's
         ' result is returned.
         _mtabank.InsertFromSimilarTable(Table._tableDef.Clone)

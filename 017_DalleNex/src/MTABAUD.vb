@@ -387,7 +387,7 @@ Public Class MTABAUD
 
     End Function
 
-    Public Function InsertFromSimilarTable(ByVal Table As MTABAUD) As Boolean
+    Public Function InsertFromSimilarTable(ByVal Table As MTABAUD) As Boolean Implements IMTABAUD.InsertFromSimilarTable
         ' The source definition's Clone is loaded into the base before Insert writes. Calling
         ' Insert first would write whatever the base held before.
         _mtabaud.InsertFromSimilarTable(Table._tableDef.Clone)

@@ -287,7 +287,7 @@ Public Class MTABTRN
 
     End Function
 
-    Public Function InsertFromSimilarTable(ByVal Table As MTABTRN) As Boolean
+    Public Function InsertFromSimilarTable(ByVal Table As MTABTRN) As Boolean Implements IMTABTRN.InsertFromSimilarTable
         ' Loads the source definition's Clone into the base, then Insert writes it, then
         ' _tableDef is re-taken. The order matters because Insert writes whatever the base
         ' holds at that moment.

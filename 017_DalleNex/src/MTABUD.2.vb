@@ -19,6 +19,7 @@ Public Interface IMTABUD
     ''' </summary>
     Property lNLAcct() As Integer
     Property sNLDept() As String
+    Property cAmt(ByVal x As Integer, ByVal y As Integer) As <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Currency)> Decimal
 #End Region
 
 #Region " Btrieve Interaction "

@@ -283,7 +283,7 @@ Public Class MTABUD
 
     End Function
 
-    Public Function InsertFromSimilarTable(ByVal Table As MTABUD) As Boolean
+    Public Function InsertFromSimilarTable(ByVal Table As MTABUD) As Boolean Implements IMTABUD.InsertFromSimilarTable
         ' Loading the Clone before Insert means the base writes the source's values. Re-taking
         ' _tableDef afterwards puts them on this wrapper.
         _mtabud.InsertFromSimilarTable(Table._tableDef.Clone)

@@ -354,7 +354,7 @@ Public Class MTACALL
 
     End Function
 
-    Public Function InsertFromSimilarTable(ByVal Table As MTACALL) As Boolean
+    Public Function InsertFromSimilarTable(ByVal Table As MTACALL) As Boolean Implements IMTACALL.InsertFromSimilarTable
         ' The source's Clone is loaded first, and Insert then writes what the base holds. Only
         ' Insert's result is returned.
         _mtacall.InsertFromSimilarTable(Table._tableDef.Clone)

@@ -4024,7 +4024,7 @@ Public Class MTACENT
     ''' buffer. False means the file and this record layout differ in size, so field reads and
     ''' writes cannot line up with the stored record. Check this before relying on any property.
     ''' </summary>
-    Public Function RecordLengthIsValid() As Boolean
+    Public Function RecordLengthIsValid() As Boolean Implements IMTACENT.RecordLengthIsValid
         Dim x As Boolean
         ' Equal lengths show that the total sizes match. They do not show that the field
         ' layouts match.
@@ -4037,7 +4037,7 @@ Public Class MTACENT
     ''' reason. This returns the file's own error value. Read it straight after the call that
     ''' returned False, before another call on the same file can change it.
     ''' </summary>
-    Public Function GetLastError() As Integer
+    Public Function GetLastError() As Integer Implements IMTACENT.GetLastError
         Dim x As Integer
         x = _BtrieveFile.GetLastError()
         Return x
@@ -4063,7 +4063,7 @@ Public Class MTACENT
     ''' written, and after a Find or Insert it describes the new buffer rather than the one held
     ''' before.
     ''' </summary>
-    Public Function CRC() As Integer
+    Public Function CRC() As Integer Implements IMTACENT.CRC
         Return Me.RecordBuffer.Crc
     End Function
 
@@ -4302,7 +4302,7 @@ Public Class MTACENT
     ''' be passed. When Table is another instance, this instance's own unsaved edits are not
     ''' inserted, and RecordBuffer stops pointing at them after the insert.
     ''' </summary>
-    Public Function InsertFromSimilarTable(ByVal Table As MTACENT) As Boolean
+    Public Function InsertFromSimilarTable(ByVal Table As MTACENT) As Boolean Implements IMTACENT.InsertFromSimilarTable
         Dim x As Boolean
         ' The file receives the result of Table.RecordBuffer.Clone(), not Table.RecordBuffer.
         ' This step must come before Insert, because Insert takes no data argument and works

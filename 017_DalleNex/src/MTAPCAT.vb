@@ -381,7 +381,7 @@ Public Class MTAPCAT
     ''' moDAO is re-fetched afterwards. Passing another opened MTAPCAT copies its current record
     ''' into this instance's table.
     ''' </summary>
-    Public Function InsertFromSimilarTable(ByVal Table As MTAPCAT) As Boolean
+    Public Function InsertFromSimilarTable(ByVal Table As MTAPCAT) As Boolean Implements IMTAPCAT.InsertFromSimilarTable
         moParent.RetrieveDAOObject(Table.moDAO.Clone())
         InsertFromSimilarTable = moParent.Insert()
         moDAO = moParent.RetrieveDAOObject()

@@ -166,7 +166,7 @@ Public Class MTAPCCCT
     ''' Table cannot be Nothing. The parent is given a clone of Table's DAO before Insert, and moDAO
     ''' is then re-fetched so this instance reflects what the parent holds.
     ''' </summary>
-    Public Function InsertFromSimilarTable(ByVal Table As MTAPCCCT) As Boolean
+    Public Function InsertFromSimilarTable(ByVal Table As MTAPCCCT) As Boolean Implements IMTAPCCCT.InsertFromSimilarTable
         moParent.RetrieveDAOObject(Table.moDAO.Clone())
         InsertFromSimilarTable = moParent.Insert()
         moDAO = moParent.RetrieveDAOObject()

@@ -243,7 +243,7 @@ Public Class MTAPCCST
     ''' source's own DAO object is not used for the insert. moDAO is re-fetched afterwards. Passing
     ''' another MTAPCCST copies its current record into this table.
     ''' </summary>
-    Public Function InsertFromSimilarTable(ByVal Table As MTAPCCST) As Boolean
+    Public Function InsertFromSimilarTable(ByVal Table As MTAPCCST) As Boolean Implements IMTAPCCST.InsertFromSimilarTable
         moParent.RetrieveDAOObject(Table.moDAO.Clone())
         InsertFromSimilarTable = moParent.Insert()
         moDAO = moParent.RetrieveDAOObject()

@@ -307,7 +307,7 @@ Public Class MTAPCRES
     ''' moDAO is re-fetched afterwards. Passing another MTAPCRES copies its current record into this
     ''' table.
     ''' </summary>
-    Public Function InsertFromSimilarTable(ByVal Table As MTAPCRES) As Boolean
+    Public Function InsertFromSimilarTable(ByVal Table As MTAPCRES) As Boolean Implements IMTAPCRES.InsertFromSimilarTable
         moParent.RetrieveDAOObject(Table.moDAO.Clone())
         InsertFromSimilarTable = moParent.Insert()
         moDAO = moParent.RetrieveDAOObject()

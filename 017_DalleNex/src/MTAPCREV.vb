@@ -202,7 +202,7 @@ Public Class MTAPCREV
     ''' Table must not be Nothing. A clone of its DAO goes to the parent first, then Insert runs,
     ''' then moDAO is re-fetched. Passing another MTAPCREV copies its current record in.
     ''' </summary>
-    Public Function InsertFromSimilarTable(ByVal Table As MTAPCREV) As Boolean
+    Public Function InsertFromSimilarTable(ByVal Table As MTAPCREV) As Boolean Implements IMTAPCREV.InsertFromSimilarTable
         moParent.RetrieveDAOObject(Table.moDAO.Clone())
         InsertFromSimilarTable = moParent.Insert()
         moDAO = moParent.RetrieveDAOObject()

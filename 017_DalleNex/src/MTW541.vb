@@ -413,7 +413,7 @@ Public Class MTW541
     ''' This is not part of IMTW541, so only callers holding the concrete class can reach it.
     ''' Table may be Me but must not be Nothing, because its mRecord is read first.
     ''' </summary>
-    Public Function InsertFromSimilarTable(ByVal Table As MTW541) As Boolean
+    Public Function InsertFromSimilarTable(ByVal Table As MTW541) As Boolean Implements IMTW541.InsertFromSimilarTable
         Dim Result As Boolean
 
         'Setup Record Fields for Insertion

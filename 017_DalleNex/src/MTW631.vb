@@ -246,7 +246,7 @@ Public Class MTW631
     ''' This is not on IMTW631, so it needs the concrete class. Table must not be Nothing,
     ''' because its mRecord is read first.
     ''' </summary>
-    Public Function InsertFromSimilarTable(ByVal Table As MTW631) As Boolean
+    Public Function InsertFromSimilarTable(ByVal Table As MTW631) As Boolean Implements IMTW631.InsertFromSimilarTable
         Dim Result As Boolean
 
         'Setup Record Fields for Insertion

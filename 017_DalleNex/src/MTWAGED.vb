@@ -145,10 +145,9 @@ Public Class MTWAGED
     End Sub
 
     ''' <summary>
-    ''' This alias has no Implements clause, so callers holding only IMTWAGED must use
-    ''' SearchByKey0 instead.
+    ''' Named alias of SearchByKey0, making the same call.
     ''' </summary>
-    Public Sub SearchByBatch(ByVal lBatch As Integer)
+    Public Sub SearchByBatch(ByVal lBatch As Integer) Implements IMTWAGED.SearchByBatch
         Me.mTable.wy(lBatch)
     End Sub
 
@@ -164,10 +163,9 @@ Public Class MTWAGED
     End Sub
 
     ''' <summary>
-    ''' Like SearchByBatch, this is reachable only through the concrete class. It makes the same
-    ''' call as SearchByKey1.
+    ''' Named alias of SearchByKey1, making the same call.
     ''' </summary>
-    Public Sub SearchByUserCodeBatch(ByVal sUserCode As String, ByVal lBatch As Integer)
+    Public Sub SearchByUserCodeBatch(ByVal sUserCode As String, ByVal lBatch As Integer) Implements IMTWAGED.SearchByUserCodeBatch
         Me.mTable.wy(sUserCode, lBatch)
     End Sub
 
@@ -282,7 +280,7 @@ Public Class MTWAGED
     ''' This is not on IMTWAGED. Table must not be Nothing, because its mRecord is read before
     ''' anything else. It may be Me, which is how Insert calls it.
     ''' </summary>
-    Public Function InsertFromSimilarTable(ByVal Table As MTWAGED) As Boolean
+    Public Function InsertFromSimilarTable(ByVal Table As MTWAGED) As Boolean Implements IMTWAGED.InsertFromSimilarTable
         Dim Result As Boolean
 
         'Setup Record Fields for Insertion

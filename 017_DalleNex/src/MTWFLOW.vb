@@ -363,7 +363,7 @@ Public Class MTWFLOW
     ''' This is not on IMTWFLOW, so it needs the concrete class. Table must not be Nothing,
     ''' because its mRecord is read first.
     ''' </summary>
-    Public Function InsertFromSimilarTable(ByVal Table As MTWFLOW) As Boolean
+    Public Function InsertFromSimilarTable(ByVal Table As MTWFLOW) As Boolean Implements IMTWFLOW.InsertFromSimilarTable
         Dim Result As Boolean
 
         'Setup Record Fields for Insertion

@@ -660,7 +660,7 @@ Public Class MTWSLIN
     ''' This is not on IMTWSLIN, so it needs the concrete class. Table may be Me but must not be
     ''' Nothing, because its mRecord is read first.
     ''' </summary>
-    Public Function InsertFromSimilarTable(ByVal Table As MTWSLIN) As Boolean
+    Public Function InsertFromSimilarTable(ByVal Table As MTWSLIN) As Boolean Implements IMTWSLIN.InsertFromSimilarTable
         Dim Result As Boolean
 
         'Setup Record Fields for Insertion

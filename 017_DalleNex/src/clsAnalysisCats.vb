@@ -10,6 +10,7 @@ Public Interface IMTANCAT
     Property iReportOrder() As Short
     Property sCat() As String
     Property sDesc() As String
+    Property cAmt(ByVal x As Integer, ByVal y As Integer) As <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Currency)> Decimal
     Property lNLAccounts() As Integer
 
     Function RecordLengthIsValid() As Boolean

@@ -5,6 +5,7 @@ Public Interface IMTANLDS
     Property sType() As String
     Property sCode() As String
     Property sDesc() As String
+    Property lNLAcct(ByVal x As Integer) As Integer
     ''' <summary>
     ''' Indexed by an Integer, so one record holds several department codes. The interface sets no
     ''' bounds on x, so callers must keep to the range the implementing class accepts.

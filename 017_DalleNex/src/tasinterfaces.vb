@@ -6,6 +6,7 @@ Public Interface IMTAPCAT
 	Property sParent() As String
 	Property sCategory() As String
 	Property sDescription() As String
+	Property sngQtyIn(ByVal Year As DalleNex.elvaLixYear, ByVal Period As DalleNex.elvaLixPeriod) As Single
 	''' <summary>
 	''' Quantities are Single. It holds whole numbers exactly only up to 16,777,216, so a
 	''' running total of 16,777,217 reads back as 16,777,216. Keep large or summed quantities in
@@ -132,6 +133,7 @@ Public Interface IMTAPCCST
 	Property sCode() As String
 	Property sDescription() As String
 	Property lCostTypeID() As Integer
+	Property cAmt(ByVal Year As DalleNex.elvaLixYear, ByVal Period As DalleNex.elvaLixPeriod) As <MarshalAs(UnmanagedType.Currency)> Decimal
 	Property sUnused() As String
 
 	Function RecordLengthIsValid() As Boolean
@@ -199,6 +201,7 @@ Public Interface IMTAPCREV
 	Property lUniqueID() As Integer
 	Property sCode() As String
 	Property sDescription() As String
+	Property cAmt(ByVal Year As DalleNex.elvaLixYear, ByVal Period As DalleNex.elvaLixPeriod) As <MarshalAs(UnmanagedType.Currency)> Decimal
 
 	Function RecordLengthIsValid() As Boolean
 	Function GetLastError() As Integer
@@ -261,6 +264,7 @@ Public Interface IMTAPCRES
 	Property lResourceTypeID() As Integer
 	Property lCostCodeID() As Integer
 	Property sNotes() As String
+	Property cAmt(ByVal Year As DalleNex.elvaLixYear, ByVal Period As DalleNex.elvaLixPeriod) As <MarshalAs(UnmanagedType.Currency)> Decimal
 	''' <summary>
 	''' Resource quantity is kept per accounting year and period as a Single, with the same
 	''' exact-integer limit as the category quantities.
