@@ -61,8 +61,8 @@ namespace LanreMex.DRANOVAN
             IMTACENT cent = new MTACENT();
             try
             {
-                cent.Open(_dataPath, "", btrOpen.btrOpenNormalAccess, eTrxIDs.TrxNoPrefix);
-                cent.FindFirst(btrLock.btrLockNone);
+                cent.Open(_dataPath, "", btrOpen.Normal, eTrxIDs.eTrxNone);
+                cent.FindFirst(btrLock.None);
                 companyName = cent.sName;
 
                 // Check conditions to exclude particular data files in particular circumstances.
@@ -167,9 +167,9 @@ namespace LanreMex.DRANOVAN
             var counter = 0;
             try
             {
-                vatReturns.Open(_dataPath, "", btrOpen.btrOpenNormalAccess, eTrxIDs.TrxNoPrefix);
+                vatReturns.Open(_dataPath, "", btrOpen.Normal, eTrxIDs.eTrxNone);
                 vatReturns.SearchByKey1(string.Empty);
-                var found = vatReturns.FindFirst(btrLock.btrLockNone);
+                var found = vatReturns.FindFirst(btrLock.None);
                 while (found)
                 {
                     // A return is listed only if it is not cancelled, has a reference number and
@@ -192,7 +192,7 @@ namespace LanreMex.DRANOVAN
                             returns.Add(period);
                         }
                     }
-                    found = vatReturns.FindNext(btrLock.btrLockNone);
+                    found = vatReturns.FindNext(btrLock.None);
                 }
             }
             finally
@@ -222,16 +222,16 @@ namespace LanreMex.DRANOVAN
             IMTAVATRT vatRates = new MTAVATRT();
             try
             {
-                vatRates.Open(_dataPath, "", btrOpen.btrOpenNormalAccess, eTrxIDs.TrxNoPrefix);
+                vatRates.Open(_dataPath, "", btrOpen.Normal, eTrxIDs.eTrxNone);
                 vatRates.SearchByKey1(string.Empty);
-                var found = vatRates.FindFirst(btrLock.btrLockNone);
+                var found = vatRates.FindFirst(btrLock.None);
                 while (found)
                 {
                     if (vatRates.sVATCancelled == "Y" || vatRates.sRefNum.Length <= 0 ||
                         vatRates.dStartDate != iStartDate ||
                         vatRates.dEndDate != iEndDate)
                     {
-                        found = vatRates.FindNext(btrLock.btrLockNone);
+                        found = vatRates.FindNext(btrLock.None);
                         continue;
                     }
 
@@ -270,8 +270,8 @@ namespace LanreMex.DRANOVAN
             IMTACENT cent = new MTACENT();
             try
             {
-                cent.Open(_dataPath, "", btrOpen.btrOpenNormalAccess, eTrxIDs.TrxNoPrefix);
-                cent.FindFirst(btrLock.btrLockNone);
+                cent.Open(_dataPath, "", btrOpen.Normal, eTrxIDs.eTrxNone);
+                cent.FindFirst(btrLock.None);
                 retVal = cent.sCoVatNum;
             }
             catch (Exception e)
@@ -297,8 +297,8 @@ namespace LanreMex.DRANOVAN
             IMTACENT cent = new MTACENT();
             try
             {
-                cent.Open(_dataPath, "", btrOpen.btrOpenNormalAccess, eTrxIDs.TrxNoPrefix);
-                cent.FindFirst(btrLock.btrLockNone);
+                cent.Open(_dataPath, "", btrOpen.Normal, eTrxIDs.eTrxNone);
+                cent.FindFirst(btrLock.None);
                 // The next-batch counter stands in for how recently the data set was used; any
                 // read failure gives 0.
                 retVal = cent.lNextBatch;
@@ -326,8 +326,8 @@ namespace LanreMex.DRANOVAN
             IMTAVER ver = new MTAVER();
             try
             {
-                ver.Open(_dataPath, "", btrOpen.btrOpenNormalAccess, eTrxIDs.TrxNoPrefix);
-                ver.FindFirst(btrLock.btrLockNone);
+                ver.Open(_dataPath, "", btrOpen.Normal, eTrxIDs.eTrxNone);
+                ver.FindFirst(btrLock.None);
                 retVal = ver.sVer;
             }
             catch (Exception e)
