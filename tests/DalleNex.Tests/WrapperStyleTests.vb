@@ -96,7 +96,7 @@ Public Class WrapperStyleTests
     Public Sub EveryTableWrapperInsertsAndReadsBackARecord()
         Dim failures As New List(Of String)
         Dim wrappers = GetType(MTAVER).Assembly.GetTypes().Where(Function(x) x.IsClass AndAlso x.Namespace = "DalleNex" AndAlso x.GetInterface("I" & x.Name) IsNot Nothing).ToList()
-        Assert.Equal(78, wrappers.Count)
+        Assert.Equal(127, wrappers.Count)
         For Each t As Type In wrappers
             Using folder As New TempFolder
                 Try
