@@ -141,6 +141,21 @@ Public Class VatReturnTableTests
     End Sub
 
     <Fact>
+    Public Sub KeyZeroThatBeginsALongerKeyTakesDuplicates()
+        Using folder As New TempFolder
+            Assert.True(New DTASOHD().Create(folder.Path))
+            Dim orders As IMTASOHD = New MTASOHD()
+            orders.Open(folder.Path)
+            For Each order As Integer In {1, 2}
+                orders.sCCode = "CUST01"
+                orders.lSONum = order
+                Assert.True(orders.Insert())
+            Next
+            Assert.Equal(2, orders.Count)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ZapEmptiesTheTableAndKeepsTheBuffer()
         Using folder As New TempFolder
             Dim t As IMTAVATRT = NewTable(folder)

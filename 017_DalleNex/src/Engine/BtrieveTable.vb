@@ -9,7 +9,8 @@ Imports Btrieve
 ''' Base of the table engines: one Btrieve file of records of class R, its position block, the
 ''' current record buffer, the key set by the last search and the status of the last call. The
 ''' file is TableName.B in the data folder unless another name is given. Each key is a list of
-''' record fields; key 0 takes no duplicates, the other keys do. Status codes are checked by
+''' record fields; key 0 takes no duplicates unless its fields begin a longer key (it is then a
+''' shorter form of that key), the other keys do. Status codes are checked by
 ''' ErrorInfo.CheckErrorCode: 0 gives True, codes such as 4 (key not found) and 9 (end of file)
 ''' give False, and fatal codes such as 3, 5, 8 and 12 throw.
 ''' </summary>
@@ -78,7 +79,7 @@ Public MustInherit Class BtrieveTable(Of R As {BtrieveRecord, New})
         For k As Integer = 0 To mKeys.Length - 1
             For i As Integer = 0 To mKeys(k).Length - 1
                 Dim f As BtrieveRecord.RecordField = Buf.Field(mKeys(k)(i))
-                Dim flags As Short = CShort(If(i < mKeys(k).Length - 1, Btrv.Segmented, 0) Or If(k > 0, Btrv.DuplicatesAllowed, 0))
+                Dim flags As Short = CShort(If(i < mKeys(k).Length - 1, Btrv.Segmented, 0) Or If(AllowsDuplicates(k), Btrv.DuplicatesAllowed, 0))
                 spec.AddRange(BitConverter.GetBytes(f.Offset))
                 spec.AddRange(BitConverter.GetBytes(f.Size))
                 spec.AddRange(BitConverter.GetBytes(flags))
@@ -89,6 +90,10 @@ Public MustInherit Class BtrieveTable(Of R As {BtrieveRecord, New})
         spec.InsertRange(0, BitConverter.GetBytes(count))
         spec.InsertRange(0, BitConverter.GetBytes(Buf.RecordLength))
         Return spec.ToArray()
+    End Function
+
+    Private Function AllowsDuplicates(ByVal k As Integer) As Boolean
+        Return k > 0 OrElse mKeys.Skip(1).Any(Function(other) other.Length > mKeys(0).Length AndAlso other.Take(mKeys(0).Length).SequenceEqual(mKeys(0)))
     End Function
 
     ''' <summary>Opens the file; a failure to open throws.</summary>
