@@ -442,6 +442,8 @@ namespace InstallerUI.ViewModels
 				this._model.RestartRequired = true;
 			};
 
+			SetupEventHandlersForLogging();
+
 			// Runs last because it writes into _model. Every Package id that appears in the file
 			// gets its display name; a repeated id keeps the last one.
 			BuildPackageIDToDisplayNameMap();

@@ -1,0 +1,12 @@
+using System.Windows.Controls;
+
+namespace InstallerUI.Views
+{
+    public partial class SystemCheckerView : UserControl
+    {
+        public SystemCheckerView()
+        {
+            InitializeComponent();
+        }
+    }
+}
