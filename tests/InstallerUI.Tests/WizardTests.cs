@@ -54,7 +54,7 @@ namespace InstallerUI.Tests
             {
                 upgrade.NextCommand.Execute(null);
                 var folder = Assert.IsType<InstallAdvancedViewModel>(s.Main.ViewModel);
-                Assert.Equal(@"Contoso\Accounts v28", Path.GetFileName(folder.InstallFolder.TrimEnd('/')));
+                Assert.EndsWith(@"Contoso\Accounts v28", folder.InstallFolder.TrimEnd('/'));
             }
         }
 
