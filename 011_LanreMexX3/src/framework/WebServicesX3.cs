@@ -112,7 +112,7 @@ namespace LanreMex.X3.framework
             return Resultjson;
         }
 
-        public Object Exec(string NomWebService, string json)
+        public dynamic Exec(string NomWebService, string json)
         {
       
             Result = MonService.run(Context, NomWebService, json);
@@ -154,7 +154,7 @@ namespace LanreMex.X3.framework
             return traiteRetour();
         }
 
-        public Object ReadResult(string NomWebService)
+        public dynamic ReadResult(string NomWebService)
         {
             // The reply is parsed twice, first as the whole result object, then its resultXml
             // text, which holds JSON because requestConfig asks for optreturn=json.
@@ -177,12 +177,12 @@ namespace LanreMex.X3.framework
             return traiteRetour();
         }
 
-        public Object ListeResult(string NomWebService, int quantite)
+        public dynamic ListeResult(string NomWebService, int quantite)
         {
             return JsonConvert.DeserializeObject(((dynamic)Liste(NomWebService, quantite)).resultXml.ToString());
         }
 
-        public Object ListeResult(string NomWebService, int quantite, string Lang)
+        public dynamic ListeResult(string NomWebService, int quantite, string Lang)
         {
             return JsonConvert.DeserializeObject(((dynamic)Liste(NomWebService, quantite, Lang)).resultXml.ToString());
         }
