@@ -93,7 +93,7 @@ Public Class WrapperStyleTests
     End Sub
 
     <Fact>
-    Public Sub EveryTableWrapperInsertsAndReadsBackARecord()
+    Public Sub EveryTableWrapperInsertsReadsBackUpdatesAndZaps()
         Dim failures As New List(Of String)
         Dim wrappers = GetType(MTAVER).Assembly.GetTypes().Where(Function(x) x.IsClass AndAlso x.Namespace = "DalleNex" AndAlso x.GetInterface("I" & x.Name) IsNot Nothing).ToList()
         Assert.Equal(127, wrappers.Count)
@@ -108,6 +108,9 @@ Public Class WrapperStyleTests
                     Assert.True(w.FindFirst())
                     Assert.Equal(1, w.Count)
                     Assert.True(w.RecordLengthIsValid())
+                    Assert.True(w.Update())
+                    Assert.True(w.Zap())
+                    Assert.Equal(0, w.Count)
                     Assert.True(w.Close())
                 Catch ex As Exception
                     failures.Add(t.Name & ": " & ex.Message)
