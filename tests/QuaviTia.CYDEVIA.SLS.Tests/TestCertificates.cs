@@ -1,10 +1,12 @@
 using System;
 using System.IO;
+using System.Linq;
 using System.Security.Cryptography.X509Certificates;
 using Org.BouncyCastle.Asn1.X509;
 using Org.BouncyCastle.Crypto;
 using Org.BouncyCastle.Crypto.Generators;
 using Org.BouncyCastle.Crypto.Operators;
+using Org.BouncyCastle.Crypto.Parameters;
 using Org.BouncyCastle.Math;
 using Org.BouncyCastle.Pkcs;
 using Org.BouncyCastle.Security;
@@ -59,11 +61,24 @@ namespace QuaviTia.CYDEVIA.SLS.Tests
             File.WriteAllBytes(ClientFile, Client.Export(X509ContentType.Pfx, Password));
         }
 
+        /// <summary>
+        /// Mono's PKCS#12 import drops the private key when one of its numbers is a byte shorter
+        /// than usual, so only keys whose numbers have their full length are used.
+        /// </summary>
         static AsymmetricCipherKeyPair NewKey()
         {
             var generator = new RsaKeyPairGenerator();
             generator.Init(new KeyGenerationParameters(Random, 1024));
-            return generator.GenerateKeyPair();
+            while (true)
+            {
+                AsymmetricCipherKeyPair pair = generator.GenerateKeyPair();
+                var key = (RsaPrivateCrtKeyParameters)pair.Private;
+                if (key.Exponent.ToByteArrayUnsigned().Length == 128
+                    && new[] { key.P, key.Q, key.DP, key.DQ, key.QInv }.All(n => n.ToByteArrayUnsigned().Length == 64))
+                {
+                    return pair;
+                }
+            }
         }
 
         static Org.BouncyCastle.X509.X509Certificate Issue(string subject, AsymmetricKeyParameter publicKey, string issuer, AsymmetricKeyParameter issuerKey, long serial)
