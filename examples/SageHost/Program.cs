@@ -169,23 +169,7 @@ static unsafe class Program
         Console.WriteLine("  related: " + string.Join(", ", converted.RelatedEntities.Select(Row)));
 
         Title("bank cloud CRUD manager");
-        var store = new Dictionary<string, string>();
-        Func<bool, IBankCloudClient.WriteMethod> writer = mustExist => (self, type, id, content) =>
-        {
-            string key = new string(type) + "/" + new string(id);
-            if (store.ContainsKey(key) != mustExist) return 0;
-            store[key] = new string(content);
-            return 1;
-        };
-        var read = new IBankCloudClient.ReadMethod((self, type, id, content) =>
-        {
-            string value;
-            if (!store.TryGetValue(new string(type) + "/" + new string(id), out value)) return 0;
-            CSGString.Assign(content, value);
-            return 1;
-        });
-        var delete = new IBankCloudClient.DeleteMethod((self, type, id) => (byte)(store.Remove(new string(type) + "/" + new string(id)) ? 1 : 0));
-        var client = (IBankCloudClient*)NativeObject.New(writer(false), read, writer(true), delete);
+        var client = IBankCloudClient.NewInMemory();
         var crud = new BankCloudCrudManager(client, "accounts", "X-Provider: accounts", "http://127.0.0.1:5080/api/", "http://127.0.0.1:5080/token");
         Console.WriteLine("settings: {0}, {1}, {2}, {3}", crud.ProductID, crud.ProviderHeader, crud.APIEndpoint, crud.APITokenServiceEndpoint);
         Console.WriteLine("create bank 1200: " + crud.Create("BankAccount", "1200", "{\"name\":\"Current\"}"));

@@ -107,5 +107,30 @@ namespace BankCloudWrapper
         {
             return NativeObject.Method<DeleteMethod>(self, 3)(self, entityType, id) != 0;
         }
+
+        /// <summary>
+        /// A client as the host lays it out, keeping its entities in memory by type and id: Create
+        /// refuses an entity that exists, Update and Read one that doesn't.
+        /// </summary>
+        public static IBankCloudClient* NewInMemory()
+        {
+            var store = new System.Collections.Generic.Dictionary<string, string>();
+            Func<bool, WriteMethod> writer = mustExist => (self, type, id, content) =>
+            {
+                string key = new string(type) + "/" + new string(id);
+                if (store.ContainsKey(key) != mustExist) return 0;
+                store[key] = new string(content);
+                return 1;
+            };
+            var read = new ReadMethod((self, type, id, content) =>
+            {
+                string value;
+                if (!store.TryGetValue(new string(type) + "/" + new string(id), out value)) return 0;
+                BankCloud.CSGString.Assign(content, value);
+                return 1;
+            });
+            var delete = new DeleteMethod((self, type, id) => (byte)(store.Remove(new string(type) + "/" + new string(id)) ? 1 : 0));
+            return (IBankCloudClient*)NativeObject.New(writer(false), read, writer(true), delete);
+        }
     }
 }

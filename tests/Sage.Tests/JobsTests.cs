@@ -53,23 +53,7 @@ public unsafe class JobsTests
     [Fact]
     public void Crud_manager_creates_reads_updates_and_deletes_through_the_native_client()
     {
-        var store = new Dictionary<string, string>();
-        Func<bool, IBankCloudClient.WriteMethod> writer = mustExist => (self, type, id, content) =>
-        {
-            string key = new string(type) + "/" + new string(id);
-            if (store.ContainsKey(key) != mustExist) return 0;
-            store[key] = new string(content);
-            return 1;
-        };
-        var read = new IBankCloudClient.ReadMethod((self, type, id, content) =>
-        {
-            string value;
-            if (!store.TryGetValue(new string(type) + "/" + new string(id), out value)) return 0;
-            CSGString.Assign(content, value);
-            return 1;
-        });
-        var delete = new IBankCloudClient.DeleteMethod((self, type, id) => (byte)(store.Remove(new string(type) + "/" + new string(id)) ? 1 : 0));
-        var crud = new BankCloudCrudManager((IBankCloudClient*)NativeObject.New(writer(false), read, writer(true), delete), "p", "h", "a", "t");
+        var crud = new BankCloudCrudManager(IBankCloudClient.NewInMemory(), "p", "h", "a", "t");
 
         Assert.True(crud.Create("Bank", "1200", "Current"));
         Assert.False(crud.Create("Bank", "1200", "again"));
