@@ -34,15 +34,17 @@ namespace LanreMex.Submission
             bool valid = customerEntitlement != null && combinedVATReturn.CompanyVATReturns.Count > 0
                 && string.IsNullOrEmpty(combinedVATReturn.ValidateMandatoryFields())
                 && string.IsNullOrEmpty(combinedVATReturn.ValidateDateFields());
-            bool duplicate = File.Exists(Store) && File.ReadLines(Store).Any(l => l.StartsWith(period + "|"));
+            string store = Store;
+            string[] accepted = File.Exists(store) ? File.ReadAllLines(store) : new string[0];
+            bool duplicate = accepted.Any(l => l.StartsWith(period + "|"));
             if (valid && !duplicate)
             {
-                long sequence = File.Exists(Store) ? File.ReadLines(Store).Count() + 1 : 1;
+                long sequence = accepted.Length + 1;
                 response.OnlineSubmissionStatus = SubmissionResponse.Status.Successful;
                 response.FormBundleNumber = $"{response.ProcessingDateTime:yyMMddHHmmss}{sequence:000000}";
                 response.ChargeRefNumber = "XV" + sequence.ToString("0000000000");
                 response.PaymentIndicator = combinedVATReturn.CombinedBox5 > 0 && combinedVATReturn.CombinedBox3 > combinedVATReturn.CombinedBox4 ? "DD" : "BANK";
-                File.AppendAllLines(Store, new[] { $"{period}|{response.FormBundleNumber}|{combinedVATReturn.SubmissionId}" });
+                File.AppendAllLines(store, new[] { $"{period}|{response.FormBundleNumber}|{combinedVATReturn.SubmissionId}" });
             }
             return response;
         }
