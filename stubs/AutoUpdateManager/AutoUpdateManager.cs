@@ -56,11 +56,14 @@ namespace Sage.Central.AutoUpdateManager
 
         private static string Line(IEntity e) => e.ProductId + "|" + e.KeyFile;
 
+        private static bool IsOf(string registration, IEntity e) =>
+            registration.StartsWith(Line(e) + "|", StringComparison.OrdinalIgnoreCase);
+
         private static List<string> Registrations() =>
             File.Exists(RegistrationsFile) ? File.ReadAllLines(RegistrationsFile).ToList() : new List<string>();
 
         public bool IsRegisteredForAutoUpdates(IEntity entity) =>
-            Registrations().Any(l => l.StartsWith(Line(entity) + "|", StringComparison.OrdinalIgnoreCase));
+            Registrations().Any(l => IsOf(l, entity));
 
         public void RegisterForAutoUpdates(IEntity entity)
         {
@@ -70,7 +73,7 @@ namespace Sage.Central.AutoUpdateManager
         public void UnregisterForAutoUpdates(IEntity entity)
         {
             File.WriteAllLines(RegistrationsFile,
-                Registrations().Where(l => !l.StartsWith(Line(entity) + "|", StringComparison.OrdinalIgnoreCase)));
+                Registrations().Where(l => !IsOf(l, entity)));
         }
 
         public ExitCode RunAutoUpdate(IEntity entity)
