@@ -141,10 +141,8 @@ namespace LanreMex
                     var fileName = Path.GetFileName(files.First());
                     // Remove everything but the status
                     fileName = fileName.ToLower()
-                        .Replace(submissionGuidDirectory, string.Empty)
                         .Replace(WhenSubmittedString, string.Empty)
                         .Replace(SubmissionID, string.Empty)
-                        .Replace("\\", string.Empty)
                         .Replace("Response.xml".ToLower(), string.Empty)
                         .Trim();
 
