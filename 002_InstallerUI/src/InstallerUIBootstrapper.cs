@@ -17,12 +17,13 @@ using InstallerUI.Views;
 namespace InstallerUI
 {
     /// <summary>
-    /// The bootstrapper application the engine creates. The engine calls Run on the thread that
-    /// created it, which becomes the UI thread.
+    /// The bootstrapper application the engine creates. The engine's OnStartup calls Run on a new
+    /// thread of its own (AsyncExecution), which becomes the UI thread: Run takes that thread's
+    /// dispatcher, which RunOnUIThread invokes on and CloseUIAndExit shuts down.
     /// </summary>
     public class InstallerUIBootstrapper : BootstrapperApplication, IUIInteractionService
     {
-        private readonly Dispatcher dispatcher = Dispatcher.CurrentDispatcher;
+        private Dispatcher dispatcher = Dispatcher.CurrentDispatcher;
         private IntPtr mainWindowHandle = IntPtr.Zero;
 
         /// <summary>
@@ -42,6 +43,7 @@ namespace InstallerUI
         /// </summary>
         protected override void Run()
         {
+            dispatcher = Dispatcher.CurrentDispatcher;
             using (var container = new CompositionContainer(new AssemblyCatalog(typeof(InstallerUIBootstrapper).Assembly)))
             {
                 var batch = new CompositionBatch();
