@@ -476,10 +476,11 @@ namespace LanreMex
             foreach (DataGridViewRow row in selectedCompaniesDataGridView.Rows)
             {
                 var companyVATReturn = row.DataBoundItem as CompanyVATReturn;
-                // The Identifier values are compared with Equals, so a reloaded company list still
-                // matches. The loop does not break, so the message is
+                // A row is the same company only when it comes from the current adapter, as each
+                // adapter numbers its companies on its own, and its Identifier is Equal, so a
+                // reloaded company list still matches. The loop does not break, so the message is
                 // shown once per matching row.
-                if (companyVATReturn != null && Equals(companyVATReturn.AvailableCompany.Identifier, availableCompany.Identifier))
+                if (companyVATReturn != null && companyVATReturn.ProxyType == _adapter.ProxyType && Equals(companyVATReturn.AvailableCompany.Identifier, availableCompany.Identifier))
                 {
                     validated = false;
                     MessageBox.Show("You can't add this as it has already been added to the list of selected companies.\n\nPlease choose a different company.", APPLICATION_NAME, MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1);

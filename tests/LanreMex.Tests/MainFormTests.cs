@@ -154,9 +154,12 @@ namespace LanreMex.Tests
         }
 
         [Fact]
-        public void AddCompany_AlreadyAddedOrWithoutVATReturns_ShowsItsMessage_AndAddsNothing()
+        public void AddCompany_AlreadyAddedFromThisAdapterOrWithoutVATReturns_ShowsItsMessage_AndAddsNothing()
         {
             _form = ShowWindow(Entitlement());
+            // Calteza's company and the test ledger's first are both numbered 1: another adapter's
+            // company is added.
+            AddCompany(CaltezaName);
             AddCompany(TestLedgerAdapter.Name);
             Shown.Clear();
 
@@ -166,7 +169,7 @@ namespace LanreMex.Tests
 
             Assert.Equal(new[] { "You can't add this as it has already been added to the list of selected companies.\n\nPlease choose a different company.",
                 "No VAT returns found for this company." }, Shown);
-            Assert.Equal(1, Selected.Rows.Count);
+            Assert.Equal(2, Selected.Rows.Count);
         }
 
         [Fact]

@@ -8,8 +8,8 @@ namespace LanreMex.Tests
     /// A second adapter, found by MEF beside the Calteza one because this assembly's name matches
     /// "LanreMex.*.dll" (exported through IAdapter's InheritedExport). Its first company has another
     /// tax number and period than Calteza's, for the clash warnings; its second has no VAT periods.
-    /// Its identifiers differ from Calteza's (the window compares identifiers across adapters). It
-    /// needs no licence module and records what the window tells it.
+    /// Its first company has Calteza's identifier, 1, as each adapter numbers its own. It needs no
+    /// licence module and records what the window tells it.
     /// </summary>
     public class TestLedgerAdapter : IAdapter
     {
@@ -26,14 +26,14 @@ namespace LanreMex.Tests
         {
             return new[]
             {
-                new AvailableCompany { CompanyName = "Northwind Ltd", Identifier = "N1" },
+                new AvailableCompany { CompanyName = "Northwind Ltd", Identifier = 1 },
                 new AvailableCompany { CompanyName = "Dormant Ltd", Identifier = "D2" }
             };
         }
 
         public CompanyVATPeriods GetCompanyVATPeriods(AvailableCompany availableCompany)
         {
-            var periods = Equals(availableCompany.Identifier, "N1")
+            var periods = Equals(availableCompany.Identifier, 1)
                 ? new[] { new VATPeriod { Identifier = 1, StartDate = new DateTime(2024, 2, 1), EndDate = new DateTime(2024, 4, 30) } }
                 : new VATPeriod[0];
             return new CompanyVATPeriods { AvailableCompany = availableCompany, CompanyName = availableCompany.CompanyName, TaxRegistrationNumber = "GB987654321", VATPeriods = periods };
