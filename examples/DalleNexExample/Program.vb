@@ -1,8 +1,9 @@
 ''' <summary>
 ''' Makes the company settings, data version and VAT returns tables in a data folder, inserts
 ''' records into each and reads them back by key.
-''' Usage: DalleNexExample.exe [DATA-FOLDER]   (default: a new folder under the temp folder; the
-''' three table files are created afresh in it)
+''' Usage: DalleNexExample.exe [DATA-FOLDER]   (default: a new folder under the temp folder). Table
+''' files that are there already are kept, and a record is inserted only when its key is not there
+''' yet, so a second run on the same folder reads the first run's records back.
 ''' </summary>
 Module Program
 
@@ -15,19 +16,25 @@ Module Program
         Call New ISAMFile().Create(folder)
         Dim cent As IMTACENT = New MTACENT()
         cent.Open(folder)
-        cent.sName = "Harbour Tools Ltd"
-        cent.sCoVatNum = "GB123456789"
-        cent.lNextBatch = 12
-        cent.Insert()
+        cent.SearchByName("Harbour Tools Ltd")
+        If Not cent.FindExact() Then
+            cent.sName = "Harbour Tools Ltd"
+            cent.sCoVatNum = "GB123456789"
+            cent.lNextBatch = 12
+            cent.Insert()
+        End If
         cent.Close()
 
         ' Data version (MTAVER.B): one record under the key VER.
         Call New MTAVERFile().Create(folder)
         Dim ver As IMTAVER = New MTAVER()
         ver.Open(folder)
-        ver.sKey = "VER"
-        ver.sVer = "27.1"
-        ver.Insert()
+        ver.SearchByKey("VER")
+        If Not ver.FindExact() Then
+            ver.sKey = "VER"
+            ver.sVer = "27.1"
+            ver.Insert()
+        End If
         ver.Close()
 
         ' VAT returns (MTAVATRT.B): two quarters, boxes 1 to 9.
@@ -35,6 +42,8 @@ Module Program
         Dim vat As IMTAVATRT = New MTAVATRT()
         vat.Open(folder)
         For quarter As Integer = 1 To 2
+            vat.SearchByKey0(quarter)
+            If vat.FindExact() Then Continue For
             Dim start As New Date(2024, quarter * 3 - 2, 1)
             vat.lRecordId = quarter
             vat.sRefNum = "2024-Q" & quarter
