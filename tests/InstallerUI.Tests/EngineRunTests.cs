@@ -1,4 +1,6 @@
+using System.IO;
 using System.Windows.Threading;
+using InstallerUI.ViewModels;
 using Microsoft.Tools.WindowsInstallerXml.Bootstrapper;
 using Xunit;
 
@@ -39,7 +41,8 @@ namespace InstallerUI.Tests
         }
 
         /// <summary>
-        /// Once any related bundle is newer, the run stays a downgrade, and detection says so.
+        /// Once any related bundle is newer, the run stays a downgrade, and detection says so and
+        /// ends the run without a plan.
         /// </summary>
         [Fact]
         public void DowngradeIsFlaggedForTheRestOfTheRun()
@@ -52,6 +55,8 @@ namespace InstallerUI.Tests
 
             Assert.True(s.Main.Downgrade);
             Assert.Contains("Sorry, we do not support downgrades.", s.Engine.Log);
+            Assert.Empty(s.Engine.Plans);
+            Assert.True(Dispatcher.CurrentDispatcher.HasShutdownStarted);
         }
 
         /// <summary>
@@ -84,6 +89,11 @@ namespace InstallerUI.Tests
             s.Events.OnDetectComplete(0);
 
             Assert.False(s.Engine.Numbers.ContainsKey("UPGRADEVERSION"));
+
+            var page = s.Show<InstallAdvancedViewModel>();
+            page.InstallFolder = Path.Combine(Path.GetTempPath(), "new");
+            page.NextCommand.Execute(null);
+            Assert.Equal("", Assert.IsType<InstallConfirmationViewModel>(s.Main.ViewModel).UpgradeText);
         }
     }
 }

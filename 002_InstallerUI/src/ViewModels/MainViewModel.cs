@@ -776,8 +776,9 @@ namespace InstallerUI.ViewModels
 					if (Display.Full == bootstrapper.Command.Display)
 					{
 						interactionService.ShowMessageBox(message);
-						interactionService.CloseUIAndExit();
 					}
+					interactionService.CloseUIAndExit();
+					return;
 				}
 				else
 				{
@@ -1022,6 +1023,11 @@ namespace InstallerUI.ViewModels
 		/// </summary>
 		private bool PathsMatch(string p1, string p2)
 		{
+			if (string.IsNullOrEmpty(p1) || string.IsNullOrEmpty(p2))
+			{
+				return false;
+			}
+
 			string j1 = Path.GetFullPath(p1);
 			string k2 = Path.GetFullPath(p2);
 
