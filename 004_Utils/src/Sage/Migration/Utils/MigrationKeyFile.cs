@@ -119,7 +119,7 @@ namespace Sage.Migration.Utils
 
         using (var ms = new MemoryStream(CypherText))
         using (var cs = new CryptoStream(ms, decryptor, CryptoStreamMode.Read))
-        using (var sr = new StreamReader(cs))
+        using (var sr = new StreamReader(cs, new UTF8Encoding(false, true)))
         {
           MigrationKey = sr.ReadToEnd();
         }
