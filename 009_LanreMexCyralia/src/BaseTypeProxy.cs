@@ -285,7 +285,7 @@ namespace LanreMex.Cyralia
                 // Once a read-only list exists, a name must appear in it, in the read-write list,
                 // or among the foreign object names.
                 include = ReadOnlyFieldNames.Contains(name) || (this.ReadWriteFieldNames != null && this.ReadWriteFieldNames.Contains(name)) ||
-                    _ForeignObjectNames.Keys.Contains(name);
+                    ForeignObjectNames.Keys.Contains(name);
             }
 
             return include;
