@@ -21,8 +21,7 @@ namespace LanreMex.DRANOVAN
         private const string ProductDescriptionText = "DRANOVANBooks Accounts";
         private const string ProductDataVersion = "6.26";
         /// <summary>
-        /// This string is parsed with double.Parse in the version check, so it must stay a plain
-        /// decimal number in the current culture.
+        /// This string is parsed as a dotted version number in the version check.
         /// </summary>
         internal const string MinimumDataVersion = ProductDataVersion;
 

@@ -143,14 +143,24 @@ namespace LanreMex.DRANOVAN
         private VersionNumberCheckResult CheckVersionNumber()
         {
             var dataVersion = GetDataVersion();
-            // The version is parsed as a double with the current culture, so "6.3" compares as 6.3
-            // and counts as lower than 6.26.
-            if (!double.TryParse(dataVersion, out var version))
+            // The version is parsed part by part, independent of culture, so "6.3" counts as lower
+            // than 6.26.
+            if (!TryParseVersion(dataVersion, out var version))
                 return new VersionNumberCheckResult(
                     VersionNumberCheckResult.ValidType.UnableToReadVersionNumber);
-            return new VersionNumberCheckResult(version >= double.Parse(Adapter.MinimumDataVersion)
+            return new VersionNumberCheckResult(
+                                TryParseVersion(Adapter.MinimumDataVersion, out var minimum) && version >= minimum
                                 ? VersionNumberCheckResult.ValidType.Valid
                                 : VersionNumberCheckResult.ValidType.VersionNumberTooLow);
+        }
+
+        private static bool TryParseVersion(string text, out Version version)
+        {
+            version = null;
+            if (string.IsNullOrWhiteSpace(text))
+                return false;
+            text = text.Trim();
+            return Version.TryParse(text.Contains(".") ? text : text + ".0", out version);
         }
 
         /// <summary>

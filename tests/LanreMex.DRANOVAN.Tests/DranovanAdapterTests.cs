@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.Globalization;
 using System.IO;
 using System.Linq;
 using System.Reflection;
@@ -146,6 +147,7 @@ namespace LanreMex.DRANOVAN.Tests
         [InlineData("sUseVAT", "", "27.1", true)]
         [InlineData(null, null, "6.26", true)]
         [InlineData(null, null, "6.25", false)]
+        [InlineData(null, null, "6.3", false)]
         [InlineData(null, null, "v27", false)]
         [InlineData(null, null, null, false)]
         public void Filters_ExcludeUnnamedDemoIrishConsolidatedNonVatAndOldOrUnreadableVersions(
@@ -155,6 +157,23 @@ namespace LanreMex.DRANOVAN.Tests
 
             Assert.Equal(included, new DranovanCompany(folder).IncludeInAvailable(out var name, _logger));
             Assert.Equal(field == "sName" ? value.Trim() : "Alder Ltd", name.Trim());
+        }
+
+        [Fact]
+        public void Filters_ReadTheVersionAlikeInACommaDecimalCulture()
+        {
+            var culture = CultureInfo.CurrentCulture;
+            CultureInfo.CurrentCulture = new CultureInfo("de-DE");
+            try
+            {
+                var folder = Company(At("DAT0000001"), "Alder Ltd", version: "27.1");
+
+                Assert.True(new DranovanCompany(folder).IncludeInAvailable(out _, _logger));
+            }
+            finally
+            {
+                CultureInfo.CurrentCulture = culture;
+            }
         }
 
         [Fact]
