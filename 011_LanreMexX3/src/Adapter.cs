@@ -117,7 +117,8 @@ namespace LanreMex.X3
         {
             var sageCompany = new Companie(availableCompany.Identifier.ToString(), webServicesX3Connect);
             string error = "Sage X3 error Update  ";
-            if (sageCompany.MajSubmission(vatPeriod, submissionResponse))
+            bool updated = sageCompany.MajSubmission(vatPeriod, submissionResponse);
+            if (updated)
             {   
                 error = "Sage X3 has been update with Response ";
             }
@@ -126,6 +127,9 @@ namespace LanreMex.X3
                 error = "Sage X3 : " + sageCompany.GetErrors();
             }
             _logger.Debug("SetSubmissionResponse, status " + submissionResponse.OnlineSubmissionStatus.ToString() + "\n" + error);
+            // On Success no update is sent, so only another status can fail to be recorded.
+            if (!updated && submissionResponse.OnlineSubmissionStatus != SubmissionResponse.Status.Successful)
+                throw new System.InvalidOperationException(error);
         }
 
         public void Close()

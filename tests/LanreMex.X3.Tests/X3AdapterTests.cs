@@ -250,5 +250,17 @@ namespace LanreMex.X3.Tests
             // On success nothing is sent; otherwise the whole response goes along.
             Assert.Equal(code == null ? null : "FB-77", (string)(entry["SUBMISSION"] == null ? null : JObject.Parse((string)entry["SUBMISSION"])["FormBundleNumber"]));
         }
+
+        [Fact]
+        public void SetSubmissionResponse_ReportsAnAnswerTheVatEntryDidNotTake()
+        {
+            var adapter = new Adapter();
+            var uk1 = SignIn(adapter, null, Password).First();
+            var period = new VATPeriod { Identifier = new PeriodIdentifier { X3Identifier = "NOSUCH" } };
+
+            var ex = Assert.Throws<InvalidOperationException>(() =>
+                adapter.SetSubmissionResponse(uk1, period, new SubmissionResponse { OnlineSubmissionStatus = SubmissionResponse.Status.Failed }));
+            Assert.Contains("VAT entry NOSUCH does not exist", ex.Message);
+        }
     }
 }
