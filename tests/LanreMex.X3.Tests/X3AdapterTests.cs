@@ -19,8 +19,9 @@ namespace LanreMex.X3.Tests
     /// <summary>
     /// Each test starts the web service stand-in on a free port with its own data folder, and
     /// saves the X3 client's connection contexts (application data = XDG_CONFIG_HOME under Mono)
-    /// in its own temp folder: STANDIN points at the stand-in, ALPHA at a closed port. The sign-in
-    /// dialog is filled and closed from a timer (run under xvfb-run).
+    /// in its own temp folder: STANDIN points at the stand-in, ALPHA at a closed port, and a short
+    /// line and one without a port are skipped. The sign-in dialog is filled and closed from a
+    /// timer (run under xvfb-run).
     /// </summary>
     public class X3AdapterTests : IDisposable
     {
@@ -55,7 +56,8 @@ namespace LanreMex.X3.Tests
             _server = new X3Server(DataFile(""), 0);
 
             Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.Combine(_folder, "config"));
-            SaveContexts(ContextLine("STANDIN", _server.Port), ContextLine("ALPHA", 1), "a line#with too few fields");
+            SaveContexts(ContextLine("STANDIN", _server.Port), ContextLine("ALPHA", 1), "a line#with too few fields",
+                ContextLine("NOPORT", 1).Replace("#1801#", "##"));
         }
 
         public void Dispose()

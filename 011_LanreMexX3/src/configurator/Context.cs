@@ -108,7 +108,10 @@ namespace LanreMex.X3.configurator
             
             // Add alias
 
-            Context context = new Context
+            Context context;
+            try
+            {
+            context = new Context
             {
                 LineNumber = _LineNumber,
                 alias = args[0],
@@ -141,6 +144,11 @@ namespace LanreMex.X3.configurator
                 comment = args[30],
                 version = args[31],
             };
+            }
+            catch (FormatException)
+            {
+                return null;
+            }
 
             return context;
         }
