@@ -188,6 +188,17 @@ namespace LanreMex.X3.Tests
         }
 
         [Fact]
+        public void GetAvailableCompanies_ServerNotAnswering_AsksAgain_UntilCancelled()
+        {
+            _server.Dispose();
+            var shown = new List<string>();
+            var companies = SignIn(new Adapter(), shown, Password, null);
+
+            Assert.Equal(2, shown.Count);
+            Assert.Empty(companies);
+        }
+
+        [Fact]
         public void GetCompanyVATPeriods_ListsTheEntriesNotInProgress_OldestFirst()
         {
             var adapter = new Adapter();

@@ -196,10 +196,17 @@ namespace LanreMex.X3.framework
             
             // The key list is cleared first so no leftover keys from an earlier caller end up in
             // the OAUS read; the user code is upper-cased for the lookup.
-            CleesParam.Add(new CAdxParamKeyValue() { key = "USR", value = Context.codeUser.ToUpper() });
-            // Read here is not wrapped in a try, so a failed call throws out of the isConnected
-            // getter instead of returning false; only status 1 counts as a valid user.
-            return ((dynamic)Read("OAUS")).status == 1;
+            try
+            {
+                CleesParam.Add(new CAdxParamKeyValue() { key = "USR", value = Context.codeUser.ToUpper() });
+                // A failed call returns false from the isConnected getter; only status 1 counts
+                // as a valid user.
+                return ((dynamic)Read("OAUS")).status == 1;
+            }
+            catch
+            {
+                return false;
+            }
         }
 
     }
