@@ -1028,21 +1028,21 @@ namespace InstallerUI.ViewModels
 				return false;
 			}
 
-			string j1 = Path.GetFullPath(p1);
-			string k2 = Path.GetFullPath(p2);
+			string fullPath1 = Path.GetFullPath(p1);
+			string fullPath2 = Path.GetFullPath(p2);
 
 			// Fix up for potential string mismatch when the firstslash comes off when provided by the registry, it may support a path without a leading slash e.g. "C:" instead of "C:/" so  we can curr support 1 leading and 1 trailing slash compare difference after we try build some combined path
-			if (k2.EndsWith(Path.DirectorySeparatorChar.ToString()))
+			if (fullPath2.EndsWith(Path.DirectorySeparatorChar.ToString()))
 			{
-				k2 = k2.TrimEnd(Path.DirectorySeparatorChar);
+				fullPath2 = fullPath2.TrimEnd(Path.DirectorySeparatorChar);
 			}
 
-			if (j1.EndsWith(Path.DirectorySeparatorChar.ToString()))
+			if (fullPath1.EndsWith(Path.DirectorySeparatorChar.ToString()))
 			{
-				j1 = j1.TrimEnd(Path.DirectorySeparatorChar);
+				fullPath1 = fullPath1.TrimEnd(Path.DirectorySeparatorChar);
 			}
 
-			return string.Equals(j1, k2, StringComparison.OrdinalIgnoreCase);
+			return string.Equals(fullPath1, fullPath2, StringComparison.OrdinalIgnoreCase);
 		}
 
 		/// <summary>
