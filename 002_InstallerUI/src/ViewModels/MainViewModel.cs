@@ -904,10 +904,10 @@ namespace InstallerUI.ViewModels
 					{
 						if (key != null)
 						{
-							object val2 = key.GetValue("06BABCE7B6846EC47A72500B41B9D3CD");
-							if (val2 != null)
+							object installLocation = key.GetValue("06BABCE7B6846EC47A72500B41B9D3CD");
+							if (installLocation != null)
 							{
-								MyAccountsFolder = val2 as string;
+								MyAccountsFolder = installLocation as string;
 								engine.StringVariables["AccountsV24Location"] = MyAccountsFolder;
 							}
 						}
