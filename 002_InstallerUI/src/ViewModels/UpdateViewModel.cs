@@ -50,8 +50,7 @@ namespace InstallerUI.ViewModels
                 // progress page's OnLoad starts the operation chosen by the model's Mode.
                 UpdateVersionString = string.Format(InstallerUI.Resources.Resource1.update_message, _model.Version.ToString()) + "\n\n" + Resources.Resource1.service_stop_message;
                 _parent.StopDataService();
-                ViewModelBase nextView = _container.GetExport<InstallProgressViewModel>().Value;
-                _parent.ViewModel = nextView;
+                _parent.ViewModel = _container.GetExport<InstallProgressViewModel>().Value;
             });
         }
 
