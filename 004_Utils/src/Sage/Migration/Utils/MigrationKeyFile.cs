@@ -150,9 +150,7 @@ namespace Sage.Migration.Utils
                           EncryptedMigrationKey = Convert.ToBase64String(CypherText)
                         };
 
-        string output = JsonConvert.SerializeObject(data, Formatting.Indented);
-
-        return output;
+        return JsonConvert.SerializeObject(data, Formatting.Indented);
       }
       catch (ArgumentException)
       {
