@@ -5,17 +5,17 @@ namespace LanreMex.Interfaces
     {
         public static string GetBusinessId(CustomerEntitlement customerEntitlement)
         {
-            string customerSerialNumber = "unknown";
-            string customerID = "unknown";
+            string accountNumber = "unknown";
+            string combinedSerialNumber = "unknown";
             if (customerEntitlement != null)
             {
-                customerSerialNumber = customerEntitlement.AccountNumber;
-                customerID = customerEntitlement.CombinedSerialNumber;
+                accountNumber = customerEntitlement.AccountNumber;
+                combinedSerialNumber = customerEntitlement.CombinedSerialNumber;
             }
 
             // With no entitlement this yields "unknown-unknown"; otherwise the account number, a
             // hyphen, then the combined serial number.
-            return customerSerialNumber + "-" + customerID;
+            return accountNumber + "-" + combinedSerialNumber;
         }
     }
 }
