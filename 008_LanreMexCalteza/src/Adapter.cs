@@ -151,8 +151,7 @@ namespace LanreMex.Calteza
 
         public CompanyVATReturnBoxes GetCompanyVATReturn(AvailableCompany availableCompany, VATPeriod vatPeriod)
         {
-            CompanyVATReturnBoxes retObject = CreateVATReturn(availableCompany, vatPeriod);
-            return retObject;
+            return CreateVATReturn(availableCompany, vatPeriod);
         }
 
         private CompanyVATReturnBoxes CreateVATReturn(AvailableCompany company, VATPeriod period)
@@ -268,9 +267,7 @@ namespace LanreMex.Calteza
                 aesAlg.Clear();
                 csCrypt.Close();
                 fsCrypt.Close();
-                string decoded = ASCIIEncoding.ASCII.GetString(contents);
-
-                return decoded;
+                return ASCIIEncoding.ASCII.GetString(contents);
             }
             catch (Exception ex)
             {
