@@ -124,9 +124,9 @@ namespace LanreMex
         {
             get
             {
-                // 9999 is not expected to be a named status, so it stands for "no response file
-                // found or its status word was not recognised".
-                var retVal = (SubmissionResponse.Status)9999;
+                // Unknown stands for "no response file found or its status word was not
+                // recognised".
+                var retVal = SubmissionResponse.Status.Unknown;
                 try
                 {
                     // Matches files named "<timestamp> <submission ID> <status>Response.xml" in
