@@ -49,8 +49,8 @@ namespace LanreMex
                     // up from the file is the registration number folder.
                     var originalFileNameDirInfo = new DirectoryInfo(OriginalFileName);
                     // Go up the tree
-                    var submissionGuidDirInfo = originalFileNameDirInfo.Parent.Parent;
-                    retVal = submissionGuidDirInfo.Name;
+                    var taxRegistrationNumberDirInfo = originalFileNameDirInfo.Parent.Parent;
+                    retVal = taxRegistrationNumberDirInfo.Name;
                 }
                 catch (Exception ex)
                 {
@@ -72,10 +72,10 @@ namespace LanreMex
                 {
                     var originalFileNameDirInfo = new DirectoryInfo(OriginalFileName);
                     // Go up the tree
-                    var submissionGuidDirInfo = originalFileNameDirInfo.Parent;
+                    var periodDirInfo = originalFileNameDirInfo.Parent;
                     // The period folder must be named exactly yyyyMM, e.g. "201904" gives 1 April
                     // 2019; anything else leaves MinValue and marks the instance invalid.
-                    retVal = DateTime.ParseExact(submissionGuidDirInfo.Name, "yyyyMM", CultureInfo.InvariantCulture);
+                    retVal = DateTime.ParseExact(periodDirInfo.Name, "yyyyMM", CultureInfo.InvariantCulture);
                 }   
                 catch (Exception ex)
                 {
@@ -134,8 +134,8 @@ namespace LanreMex
                     var file = $"{WhenSubmittedString} {SubmissionIDString} *Response.xml";
                     var inputFileDirInfo = new DirectoryInfo(OriginalFileName);
                     // Go up the tree
-                    var submissionGuidDirectory = inputFileDirInfo.Parent.FullName;
-                    var files = Directory.GetFiles(submissionGuidDirectory, file, SearchOption.TopDirectoryOnly);
+                    var periodDirectory = inputFileDirInfo.Parent.FullName;
+                    var files = Directory.GetFiles(periodDirectory, file, SearchOption.TopDirectoryOnly);
                     // First throws when no response file exists; that is logged, but unlike the
                     // other getters it leaves IsValid unchanged.
                     var fileName = Path.GetFileName(files.First());
