@@ -32,7 +32,7 @@ namespace Sage.Accounts.Integration
 
             DateTime staticDatePoint = new DateTime(1969, 12, 31);
 
-            TimeSpan test = (TimeSpan)(dateTime - staticDatePoint);
+            TimeSpan test = dateTime - staticDatePoint;
 
             accountsDate = (UInt16)((UInt32)test.TotalDays);
 
