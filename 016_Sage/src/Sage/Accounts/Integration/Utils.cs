@@ -32,9 +32,9 @@ namespace Sage.Accounts.Integration
 
             DateTime staticDatePoint = new DateTime(1969, 12, 31);
 
-            TimeSpan test = dateTime - staticDatePoint;
+            TimeSpan sinceDatePoint = dateTime - staticDatePoint;
 
-            accountsDate = (UInt16)((UInt32)test.TotalDays);
+            accountsDate = (UInt16)((UInt32)sinceDatePoint.TotalDays);
 
             return accountsDate;
         }
