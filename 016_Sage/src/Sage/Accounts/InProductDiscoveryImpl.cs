@@ -15,8 +15,7 @@ namespace Sage.Accounts
             {
                 string contentImageBlock = string.Empty;
 
-                string featureName = FeatureName;
-                contentImageBlock = string.Format("<img alt='{0}' src='{1}' >", featureName, imageName);
+                contentImageBlock = string.Format("<img alt='{0}' src='{1}' >", FeatureName, imageName);
                 return contentImageBlock;
             }
 
