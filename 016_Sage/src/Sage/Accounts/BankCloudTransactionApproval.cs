@@ -123,14 +123,14 @@ namespace Sage.Accounts
         {
             List<Column> Columns = new List<Column>();
 
-            Column nameColumn = new Column("Rule", "Rule", 100, true);
+            Column ruleColumn = new Column("Rule", "Rule", 100, true);
             Column bankColumn = new Column("Bank", "Bank", 100, false);
             Column typeColumn = new Column("Type", "Type", 100, false);
             Column dateColumn = new Column("Date", "Date", 100, false);
             Column refColumn = new Column("Ref", "Ref", 100, false);
             Column amountColumn = new Column("Amount", "Amount", 100, false);
 
-            Columns.Add(nameColumn);
+            Columns.Add(ruleColumn);
             Columns.Add(bankColumn);
             Columns.Add(typeColumn);
             Columns.Add(dateColumn);
@@ -155,13 +155,13 @@ namespace Sage.Accounts
             {
                 if (sortInfo.Name == "Rule")
                 {
-                    Comparison<transactionInfo> nameCompare = new Comparison<transactionInfo>(CompareRule);
-                    sortedCache.Sort(nameCompare);
+                    Comparison<transactionInfo> ruleCompare = new Comparison<transactionInfo>(CompareRule);
+                    sortedCache.Sort(ruleCompare);
                 }
                 else if (sortInfo.Name == "Bank")
                 {
-                    Comparison<transactionInfo> descriptionCompare = new Comparison<transactionInfo>(CompareBank);
-                    sortedCache.Sort(descriptionCompare);
+                    Comparison<transactionInfo> bankCompare = new Comparison<transactionInfo>(CompareBank);
+                    sortedCache.Sort(bankCompare);
                 }
                 else if (sortInfo.Name == "Type")
                 {
