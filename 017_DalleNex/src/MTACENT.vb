@@ -31,9 +31,8 @@ Public Class MTACENT
         ' produced.
         Try
             _BtrieveFile = New ISAMFile()
-            ' The cast throws if the file's buffer cannot be converted to MTACENTRecord. Every
-            ' property depends on this field being set.
-            RecordBuffer = CType(_BtrieveFile.Buffer, MTACENTRecord)
+            ' Every property depends on this field being set.
+            RecordBuffer = _BtrieveFile.Buffer
         Catch ex As Exception
             Throw ex
         End Try
@@ -4178,7 +4177,7 @@ Public Class MTACENT
         ' check the result before trusting any property.
         x = _BtrieveFile.FindLessOrEqual(LockType)
         'Repoint the record buffer 
-        Me.RecordBuffer = CType(_BtrieveFile.Buffer, MTACENTRecord)
+        Me.RecordBuffer = _BtrieveFile.Buffer
         Return x
 
     End Function
@@ -4191,7 +4190,7 @@ Public Class MTACENT
         Dim x As Boolean
         x = _BtrieveFile.FindLessThan(LockType)
         'Repoint the record buffer 
-        Me.RecordBuffer = CType(_BtrieveFile.Buffer, MTACENTRecord)
+        Me.RecordBuffer = _BtrieveFile.Buffer
         Return x
 
     End Function
@@ -4204,7 +4203,7 @@ Public Class MTACENT
         Dim x As Boolean
         x = _BtrieveFile.FindLast(LockType)
         'Repoint the record buffer 
-        Me.RecordBuffer = CType(_BtrieveFile.Buffer, MTACENTRecord)
+        Me.RecordBuffer = _BtrieveFile.Buffer
         Return x
 
     End Function
@@ -4217,7 +4216,7 @@ Public Class MTACENT
         Dim x As Boolean
         x = _BtrieveFile.FindPrevious(LockType)
         'Repoint the record buffer 
-        Me.RecordBuffer = CType(_BtrieveFile.Buffer, MTACENTRecord)
+        Me.RecordBuffer = _BtrieveFile.Buffer
         Return x
 
     End Function
@@ -4230,7 +4229,7 @@ Public Class MTACENT
         Dim x As Boolean
         x = _BtrieveFile.FindExact(LockType)
         'Repoint the record buffer 
-        Me.RecordBuffer = CType(_BtrieveFile.Buffer, MTACENTRecord)
+        Me.RecordBuffer = _BtrieveFile.Buffer
         Return x
 
     End Function
@@ -4243,7 +4242,7 @@ Public Class MTACENT
         Dim x As Boolean
         x = _BtrieveFile.FindNext(LockType)
         'Repoint the record buffer 
-        Me.RecordBuffer = CType(_BtrieveFile.Buffer, MTACENTRecord)
+        Me.RecordBuffer = _BtrieveFile.Buffer
         Return x
 
     End Function
@@ -4256,7 +4255,7 @@ Public Class MTACENT
         Dim x As Boolean
         x = _BtrieveFile.FindFirst(LockType)
         'Repoint the record buffer 
-        Me.RecordBuffer = CType(_BtrieveFile.Buffer, MTACENTRecord)
+        Me.RecordBuffer = _BtrieveFile.Buffer
         Return x
 
     End Function
@@ -4269,7 +4268,7 @@ Public Class MTACENT
         Dim x As Boolean
         x = _BtrieveFile.FindNearest(LockType)
         'Repoint the record buffer 
-        Me.RecordBuffer = CType(_BtrieveFile.Buffer, MTACENTRecord)
+        Me.RecordBuffer = _BtrieveFile.Buffer
         Return x
 
     End Function
@@ -4312,7 +4311,7 @@ Public Class MTACENT
         ' value. The repoint that follows runs either way.
         x = _BtrieveFile.Insert()
         'Repoint the record buffer 
-        Me.RecordBuffer = CType(_BtrieveFile.Buffer, MTACENTRecord)
+        Me.RecordBuffer = _BtrieveFile.Buffer
         Return x
     End Function
 
