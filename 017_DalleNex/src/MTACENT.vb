@@ -4024,11 +4024,9 @@ Public Class MTACENT
     ''' writes cannot line up with the stored record. Check this before relying on any property.
     ''' </summary>
     Public Function RecordLengthIsValid() As Boolean Implements IMTACENT.RecordLengthIsValid
-        Dim x As Boolean
         ' Equal lengths show that the total sizes match. They do not show that the field
         ' layouts match.
-        x = _BtrieveFile.Length = RecordBuffer.Length
-        Return x
+        Return _BtrieveFile.Length = RecordBuffer.Length
     End Function
 
     ''' <summary>
@@ -4037,9 +4035,7 @@ Public Class MTACENT
     ''' returned False, before another call on the same file can change it.
     ''' </summary>
     Public Function GetLastError() As Integer Implements IMTACENT.GetLastError
-        Dim x As Integer
-        x = _BtrieveFile.GetLastError()
-        Return x
+        Return _BtrieveFile.GetLastError()
     End Function
 
     ''' <summary>
@@ -4100,9 +4096,7 @@ Public Class MTACENT
     ''' its properties reflect the file again.
     ''' </summary>
     Public Function ReIndex() As Boolean Implements IMTACENT.ReIndex
-        Dim x As Boolean
-        x = _BtrieveFile.ReIndex()
-        Return x
+        Return _BtrieveFile.ReIndex()
     End Function
 #End Region
 
@@ -4126,9 +4120,7 @@ Public Class MTACENT
     ''' read after closing, but the Finds, Update and Insert need the file open again.
     ''' </summary>
     Public Function Close() As Boolean Implements IMTACENT.Close
-        Dim x As Boolean
-        x = _BtrieveFile.Close()
-        Return x
+        Return _BtrieveFile.Close()
     End Function
 #End Region
 
