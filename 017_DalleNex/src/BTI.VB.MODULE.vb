@@ -1,8 +1,8 @@
 Imports System.Runtime.InteropServices
 
 ''' <summary>
-''' Every account field below reads and writes straight through to c, the data class that t
-''' hands out. Nothing is stored on this class itself, so whatever c points to at the moment is
+''' Every account field below reads and writes straight through to dataClass, the data class that engine
+''' hands out. Nothing is stored on this class itself, so whatever dataClass points to at the moment is
 ''' what the properties show.
 ''' </summary>
 Public Class MTANAM
@@ -13,10 +13,10 @@ Public Class MTANAM
     ''' </summary>
     Property sSLCode() As String Implements IMTANAM.sSLCode
         Get
-            Return c.sSLCode
+            Return dataClass.sSLCode
         End Get
         Set(ByVal value As String)
-            c.sSLCode = value
+            dataClass.sSLCode = value
         End Set
     End Property
     ''' <summary>
@@ -24,10 +24,10 @@ Public Class MTANAM
     ''' </summary>
     Property sPLCode() As String Implements IMTANAM.sPLCode
         Get
-            Return c.sPLCode
+            Return dataClass.sPLCode
         End Get
         Set(ByVal value As String)
-            c.sPLCode = value
+            dataClass.sPLCode = value
         End Set
     End Property
     ''' <summary>
@@ -35,22 +35,22 @@ Public Class MTANAM
     ''' </summary>
     Property sName() As String Implements IMTANAM.sName
         Get
-            Return c.sName
+            Return dataClass.sName
         End Get
         Set(ByVal value As String)
-            c.sName = value
+            dataClass.sName = value
         End Set
     End Property
     ''' <summary>
-    ''' The index is passed to c unchanged and is not checked here, so the valid range for x is
-    ''' whatever c's address array allows. The same holds for every other property that takes x.
+    ''' The index is passed to dataClass unchanged and is not checked here, so the valid range for x is
+    ''' whatever dataClass's address array allows. The same holds for every other property that takes x.
     ''' </summary>
     Property sAddr(x As Integer) As String Implements IMTANAM.sAddr
         Get
-            Return c.sAddr(x)
+            Return dataClass.sAddr(x)
         End Get
         Set(ByVal value As String)
-            c.sAddr(x) = value
+            dataClass.sAddr(x) = value
         End Set
     End Property
     ''' <summary>
@@ -58,10 +58,10 @@ Public Class MTANAM
     ''' </summary>
     Property sSLPostCode() As String Implements IMTANAM.sSLPostCode
         Get
-            Return c.sSLPostCode
+            Return dataClass.sSLPostCode
         End Get
         Set(ByVal value As String)
-            c.sSLPostCode = value
+            dataClass.sSLPostCode = value
         End Set
     End Property
     ''' <summary>
@@ -69,178 +69,178 @@ Public Class MTANAM
     ''' </summary>
     Property sPLPostCode() As String Implements IMTANAM.sPLPostCode
         Get
-            Return c.sPLPostCode
+            Return dataClass.sPLPostCode
         End Get
         Set(ByVal value As String)
-            c.sPLPostCode = value
+            dataClass.sPLPostCode = value
         End Set
     End Property
     Property sCountry() As String Implements IMTANAM.sCountry
         Get
-            Return c.sCountry
+            Return dataClass.sCountry
         End Get
         Set(ByVal value As String)
-            c.sCountry = value
+            dataClass.sCountry = value
         End Set
     End Property
     Property sWebSite() As String Implements IMTANAM.sWebSite
         Get
-            Return c.sWebSite
+            Return dataClass.sWebSite
         End Get
         Set(ByVal value As String)
-            c.sWebSite = value
+            dataClass.sWebSite = value
         End Set
     End Property
     Property sSLContact(x As Integer) As String Implements IMTANAM.sSLContact
         Get
-            Return c.sSLContact(x)
+            Return dataClass.sSLContact(x)
         End Get
         Set(ByVal value As String)
-            c.sSLContact(x) = value
+            dataClass.sSLContact(x) = value
         End Set
     End Property
     Property sSLSalute(x As Integer) As String Implements IMTANAM.sSLSalute
         Get
-            Return c.sSLSalute(x)
+            Return dataClass.sSLSalute(x)
         End Get
         Set(ByVal value As String)
-            c.sSLSalute(x) = value
+            dataClass.sSLSalute(x) = value
         End Set
     End Property
     Property sSLTel(x As Integer) As String Implements IMTANAM.sSLTel
         Get
-            Return c.sSLTel(x)
+            Return dataClass.sSLTel(x)
         End Get
         Set(ByVal value As String)
-            c.sSLTel(x) = value
+            dataClass.sSLTel(x) = value
         End Set
     End Property
     Property sOldSLTelExt(x As Integer) As String Implements IMTANAM.sOldSLTelExt
         Get
-            Return c.sOldSLTelExt(x)
+            Return dataClass.sOldSLTelExt(x)
         End Get
         Set(ByVal value As String)
-            c.sOldSLTelExt(x) = value
+            dataClass.sOldSLTelExt(x) = value
         End Set
     End Property
     Property sSLFax(x As Integer) As String Implements IMTANAM.sSLFax
         Get
-            Return c.sSLFax(x)
+            Return dataClass.sSLFax(x)
         End Get
         Set(ByVal value As String)
-            c.sSLFax(x) = value
+            dataClass.sSLFax(x) = value
         End Set
     End Property
     Property sSLSaluteFlag(x As Integer) As String Implements IMTANAM.sSLSaluteFlag
         Get
-            Return c.sSLSaluteFlag(x)
+            Return dataClass.sSLSaluteFlag(x)
         End Get
         Set(ByVal value As String)
-            c.sSLSaluteFlag(x) = value
+            dataClass.sSLSaluteFlag(x) = value
         End Set
     End Property
     Property sSLEMail(x As Integer) As String Implements IMTANAM.sSLEMail
         Get
-            Return c.sSLEMail(x)
+            Return dataClass.sSLEMail(x)
         End Get
         Set(ByVal value As String)
-            c.sSLEMail(x) = value
+            dataClass.sSLEMail(x) = value
         End Set
     End Property
     Property sPLContact(x As Integer) As String Implements IMTANAM.sPLContact
         Get
-            Return c.sPLContact(x)
+            Return dataClass.sPLContact(x)
         End Get
         Set(ByVal value As String)
-            c.sPLContact(x) = value
+            dataClass.sPLContact(x) = value
         End Set
     End Property
     Property sPLSalute(x As Integer) As String Implements IMTANAM.sPLSalute
         Get
-            Return c.sPLSalute(x)
+            Return dataClass.sPLSalute(x)
         End Get
         Set(ByVal value As String)
-            c.sPLSalute(x) = value
+            dataClass.sPLSalute(x) = value
         End Set
     End Property
     Property sPLTel(x As Integer) As String Implements IMTANAM.sPLTel
         Get
-            Return c.sPLTel(x)
+            Return dataClass.sPLTel(x)
         End Get
         Set(ByVal value As String)
-            c.sPLTel(x) = value
+            dataClass.sPLTel(x) = value
         End Set
     End Property
     Property sOldPLTelExt(x As Integer) As String Implements IMTANAM.sOldPLTelExt
         Get
-            Return c.sOldPLTelExt(x)
+            Return dataClass.sOldPLTelExt(x)
         End Get
         Set(ByVal value As String)
-            c.sOldPLTelExt(x) = value
+            dataClass.sOldPLTelExt(x) = value
         End Set
     End Property
     Property sPLFax(x As Integer) As String Implements IMTANAM.sPLFax
         Get
-            Return c.sPLFax(x)
+            Return dataClass.sPLFax(x)
         End Get
         Set(ByVal value As String)
-            c.sPLFax(x) = value
+            dataClass.sPLFax(x) = value
         End Set
     End Property
     Property sPLSaluteFlag(x As Integer) As String Implements IMTANAM.sPLSaluteFlag
         Get
-            Return c.sPLSaluteFlag(x)
+            Return dataClass.sPLSaluteFlag(x)
         End Get
         Set(ByVal value As String)
-            c.sPLSaluteFlag(x) = value
+            dataClass.sPLSaluteFlag(x) = value
         End Set
     End Property
     Property sPLEMail(x As Integer) As String Implements IMTANAM.sPLEMail
         Get
-            Return c.sPLEMail(x)
+            Return dataClass.sPLEMail(x)
         End Get
         Set(ByVal value As String)
-            c.sPLEMail(x) = value
+            dataClass.sPLEMail(x) = value
         End Set
     End Property
     Property dStDate() As Integer Implements IMTANAM.dStDate
         Get
-            Return c.dStDate
+            Return dataClass.dStDate
         End Get
         Set(ByVal value As Integer)
-            c.dStDate = value
+            dataClass.dStDate = value
         End Set
     End Property
     Property sPayVAT() As String Implements IMTANAM.sPayVAT
         Get
-            Return c.sPayVAT
+            Return dataClass.sPayVAT
         End Get
         Set(ByVal value As String)
-            c.sPayVAT = value
+            dataClass.sPayVAT = value
         End Set
     End Property
     Property sGetStmt() As String Implements IMTANAM.sGetStmt
         Get
-            Return c.sGetStmt
+            Return dataClass.sGetStmt
         End Get
         Set(ByVal value As String)
-            c.sGetStmt = value
+            dataClass.sGetStmt = value
         End Set
     End Property
     Property sCustType() As String Implements IMTANAM.sCustType
         Get
-            Return c.sCustType
+            Return dataClass.sCustType
         End Get
         Set(ByVal value As String)
-            c.sCustType = value
+            dataClass.sCustType = value
         End Set
     End Property
     Property sDynamicDiscount() As String Implements IMTANAM.sDynamicDiscount
         Get
-            Return c.sDynamicDiscount
+            Return dataClass.sDynamicDiscount
         End Get
         Set(ByVal value As String)
-            c.sDynamicDiscount = value
+            dataClass.sDynamicDiscount = value
         End Set
     End Property
     ''' <summary>
@@ -248,18 +248,18 @@ Public Class MTANAM
     ''' </summary>
     Property sSalesPerson() As String Implements IMTANAM.sSalesPerson
         Get
-            Return c.sSalesPerson
+            Return dataClass.sSalesPerson
         End Get
         Set(ByVal value As String)
-            c.sSalesPerson = value
+            dataClass.sSalesPerson = value
         End Set
     End Property
     Property sSendMail() As String Implements IMTANAM.sSendMail
         Get
-            Return c.sSendMail
+            Return dataClass.sSendMail
         End Get
         Set(ByVal value As String)
-            c.sSendMail = value
+            dataClass.sSendMail = value
         End Set
     End Property
     ''' <summary>
@@ -270,74 +270,74 @@ Public Class MTANAM
     ''' </summary>
     Property cSLCrLimit() As <MarshalAs(UnmanagedType.Currency)> Decimal Implements IMTANAM.cSLCrLimit
         Get
-            Return c.cSLCrLimit
+            Return dataClass.cSLCrLimit
         End Get
         Set(<MarshalAs(UnmanagedType.Currency)> ByVal value As Decimal)
-            c.cSLCrLimit = value
+            dataClass.cSLCrLimit = value
         End Set
     End Property
     Property dSLOldInvDate() As Integer Implements IMTANAM.dSLOldInvDate
         Get
-            Return c.dSLOldInvDate
+            Return dataClass.dSLOldInvDate
         End Get
         Set(ByVal value As Integer)
-            c.dSLOldInvDate = value
+            dataClass.dSLOldInvDate = value
         End Set
     End Property
     Property cSLOldInvAmt() As <MarshalAs(UnmanagedType.Currency)> Decimal Implements IMTANAM.cSLOldInvAmt
         Get
-            Return c.cSLOldInvAmt
+            Return dataClass.cSLOldInvAmt
         End Get
         Set(<MarshalAs(UnmanagedType.Currency)> ByVal value As Decimal)
-            c.cSLOldInvAmt = value
+            dataClass.cSLOldInvAmt = value
         End Set
     End Property
     Property dSLOldBatDate() As Integer Implements IMTANAM.dSLOldBatDate
         Get
-            Return c.dSLOldBatDate
+            Return dataClass.dSLOldBatDate
         End Get
         Set(ByVal value As Integer)
-            c.dSLOldBatDate = value
+            dataClass.dSLOldBatDate = value
         End Set
     End Property
     Property cSLSOrdAmt() As <MarshalAs(UnmanagedType.Currency)> Decimal Implements IMTANAM.cSLSOrdAmt
         Get
-            Return c.cSLSOrdAmt
+            Return dataClass.cSLSOrdAmt
         End Get
         Set(<MarshalAs(UnmanagedType.Currency)> ByVal value As Decimal)
-            c.cSLSOrdAmt = value
+            dataClass.cSLSOrdAmt = value
         End Set
     End Property
     Property dSLLastSale() As Integer Implements IMTANAM.dSLLastSale
         Get
-            Return c.dSLLastSale
+            Return dataClass.dSLLastSale
         End Get
         Set(ByVal value As Integer)
-            c.dSLLastSale = value
+            dataClass.dSLLastSale = value
         End Set
     End Property
     Property dSLLastPmt() As Integer Implements IMTANAM.dSLLastPmt
         Get
-            Return c.dSLLastPmt
+            Return dataClass.dSLLastPmt
         End Get
         Set(ByVal value As Integer)
-            c.dSLLastPmt = value
+            dataClass.dSLLastPmt = value
         End Set
     End Property
     Property lSLAvgPmtDays() As Integer Implements IMTANAM.lSLAvgPmtDays
         Get
-            Return c.lSLAvgPmtDays
+            Return dataClass.lSLAvgPmtDays
         End Get
         Set(ByVal value As Integer)
-            c.lSLAvgPmtDays = value
+            dataClass.lSLAvgPmtDays = value
         End Set
     End Property
     Property lSLAvgPmtCalcd() As Integer Implements IMTANAM.lSLAvgPmtCalcd
         Get
-            Return c.lSLAvgPmtCalcd
+            Return dataClass.lSLAvgPmtCalcd
         End Get
         Set(ByVal value As Integer)
-            c.lSLAvgPmtCalcd = value
+            dataClass.lSLAvgPmtCalcd = value
         End Set
     End Property
     ''' <summary>
@@ -346,450 +346,450 @@ Public Class MTANAM
     ''' </summary>
     Property sngSLLUDiscPerc() As Single Implements IMTANAM.sngSLLUDiscPerc
         Get
-            Return c.sngSLLUDiscPerc
+            Return dataClass.sngSLLUDiscPerc
         End Get
         Set(ByVal value As Single)
-            c.sngSLLUDiscPerc = value
+            dataClass.sngSLLUDiscPerc = value
         End Set
     End Property
     Property sngSLStdDiscPerc() As Single Implements IMTANAM.sngSLStdDiscPerc
         Get
-            Return c.sngSLStdDiscPerc
+            Return dataClass.sngSLStdDiscPerc
         End Get
         Set(ByVal value As Single)
-            c.sngSLStdDiscPerc = value
+            dataClass.sngSLStdDiscPerc = value
         End Set
     End Property
     Property iSLLUDiscDays() As Short Implements IMTANAM.iSLLUDiscDays
         Get
-            Return c.iSLLUDiscDays
+            Return dataClass.iSLLUDiscDays
         End Get
         Set(ByVal value As Short)
-            c.iSLLUDiscDays = value
+            dataClass.iSLLUDiscDays = value
         End Set
     End Property
     Property iSLStdDiscDays() As Short Implements IMTANAM.iSLStdDiscDays
         Get
-            Return c.iSLStdDiscDays
+            Return dataClass.iSLStdDiscDays
         End Get
         Set(ByVal value As Short)
-            c.iSLStdDiscDays = value
+            dataClass.iSLStdDiscDays = value
         End Set
     End Property
     Property cPLCrLimit() As <MarshalAs(UnmanagedType.Currency)> Decimal Implements IMTANAM.cPLCrLimit
         Get
-            Return c.cPLCrLimit
+            Return dataClass.cPLCrLimit
         End Get
         Set(<MarshalAs(UnmanagedType.Currency)> ByVal value As Decimal)
-            c.cPLCrLimit = value
+            dataClass.cPLCrLimit = value
         End Set
     End Property
     Property dPLOldInvDate() As Integer Implements IMTANAM.dPLOldInvDate
         Get
-            Return c.dPLOldInvDate
+            Return dataClass.dPLOldInvDate
         End Get
         Set(ByVal value As Integer)
-            c.dPLOldInvDate = value
+            dataClass.dPLOldInvDate = value
         End Set
     End Property
     Property cPLOldInvAmt() As <MarshalAs(UnmanagedType.Currency)> Decimal Implements IMTANAM.cPLOldInvAmt
         Get
-            Return c.cPLOldInvAmt
+            Return dataClass.cPLOldInvAmt
         End Get
         Set(<MarshalAs(UnmanagedType.Currency)> ByVal value As Decimal)
-            c.cPLOldInvAmt = value
+            dataClass.cPLOldInvAmt = value
         End Set
     End Property
     Property dPLOldBatDate() As Integer Implements IMTANAM.dPLOldBatDate
         Get
-            Return c.dPLOldBatDate
+            Return dataClass.dPLOldBatDate
         End Get
         Set(ByVal value As Integer)
-            c.dPLOldBatDate = value
+            dataClass.dPLOldBatDate = value
         End Set
     End Property
     Property cPLPOrdAmt() As <MarshalAs(UnmanagedType.Currency)> Decimal Implements IMTANAM.cPLPOrdAmt
         Get
-            Return c.cPLPOrdAmt
+            Return dataClass.cPLPOrdAmt
         End Get
         Set(<MarshalAs(UnmanagedType.Currency)> ByVal value As Decimal)
-            c.cPLPOrdAmt = value
+            dataClass.cPLPOrdAmt = value
         End Set
     End Property
     Property dPLLastPurch() As Integer Implements IMTANAM.dPLLastPurch
         Get
-            Return c.dPLLastPurch
+            Return dataClass.dPLLastPurch
         End Get
         Set(ByVal value As Integer)
-            c.dPLLastPurch = value
+            dataClass.dPLLastPurch = value
         End Set
     End Property
     Property dPLLastPmt() As Integer Implements IMTANAM.dPLLastPmt
         Get
-            Return c.dPLLastPmt
+            Return dataClass.dPLLastPmt
         End Get
         Set(ByVal value As Integer)
-            c.dPLLastPmt = value
+            dataClass.dPLLastPmt = value
         End Set
     End Property
     Property lPLAvgPmtCalcd() As Integer Implements IMTANAM.lPLAvgPmtCalcd
         Get
-            Return c.lPLAvgPmtCalcd
+            Return dataClass.lPLAvgPmtCalcd
         End Get
         Set(ByVal value As Integer)
-            c.lPLAvgPmtCalcd = value
+            dataClass.lPLAvgPmtCalcd = value
         End Set
     End Property
     Property lPLAvgPmtDays() As Integer Implements IMTANAM.lPLAvgPmtDays
         Get
-            Return c.lPLAvgPmtDays
+            Return dataClass.lPLAvgPmtDays
         End Get
         Set(ByVal value As Integer)
-            c.lPLAvgPmtDays = value
+            dataClass.lPLAvgPmtDays = value
         End Set
     End Property
     Property sngPLLUDiscPerc() As Single Implements IMTANAM.sngPLLUDiscPerc
         Get
-            Return c.sngPLLUDiscPerc
+            Return dataClass.sngPLLUDiscPerc
         End Get
         Set(ByVal value As Single)
-            c.sngPLLUDiscPerc = value
+            dataClass.sngPLLUDiscPerc = value
         End Set
     End Property
     Property sngPLStdDiscPerc() As Single Implements IMTANAM.sngPLStdDiscPerc
         Get
-            Return c.sngPLStdDiscPerc
+            Return dataClass.sngPLStdDiscPerc
         End Get
         Set(ByVal value As Single)
-            c.sngPLStdDiscPerc = value
+            dataClass.sngPLStdDiscPerc = value
         End Set
     End Property
     Property iPLLUDiscDays() As Short Implements IMTANAM.iPLLUDiscDays
         Get
-            Return c.iPLLUDiscDays
+            Return dataClass.iPLLUDiscDays
         End Get
         Set(ByVal value As Short)
-            c.iPLLUDiscDays = value
+            dataClass.iPLLUDiscDays = value
         End Set
     End Property
     Property iPLStdDiscDays() As Short Implements IMTANAM.iPLStdDiscDays
         Get
-            Return c.iPLStdDiscDays
+            Return dataClass.iPLStdDiscDays
         End Get
         Set(ByVal value As Short)
-            c.iPLStdDiscDays = value
+            dataClass.iPLStdDiscDays = value
         End Set
     End Property
     Property dStopDate() As Integer Implements IMTANAM.dStopDate
         Get
-            Return c.dStopDate
+            Return dataClass.dStopDate
         End Get
         Set(ByVal value As Integer)
-            c.dStopDate = value
+            dataClass.dStopDate = value
         End Set
     End Property
     Property sStopWho() As String Implements IMTANAM.sStopWho
         Get
-            Return c.sStopWho
+            Return dataClass.sStopWho
         End Get
         Set(ByVal value As String)
-            c.sStopWho = value
+            dataClass.sStopWho = value
         End Set
     End Property
     Property sOnStop() As String Implements IMTANAM.sOnStop
         Get
-            Return c.sOnStop
+            Return dataClass.sOnStop
         End Get
         Set(ByVal value As String)
-            c.sOnStop = value
+            dataClass.sOnStop = value
         End Set
     End Property
     Property iStopDays() As Short Implements IMTANAM.iStopDays
         Get
-            Return c.iStopDays
+            Return dataClass.iStopDays
         End Get
         Set(ByVal value As Short)
-            c.iStopDays = value
+            dataClass.iStopDays = value
         End Set
     End Property
     Property sUseEPmt() As String Implements IMTANAM.sUseEPmt
         Get
-            Return c.sUseEPmt
+            Return dataClass.sUseEPmt
         End Get
         Set(ByVal value As String)
-            c.sUseEPmt = value
+            dataClass.sUseEPmt = value
         End Set
     End Property
     Property sBACSRef() As String Implements IMTANAM.sBACSRef
         Get
-            Return c.sBACSRef
+            Return dataClass.sBACSRef
         End Get
         Set(ByVal value As String)
-            c.sBACSRef = value
+            dataClass.sBACSRef = value
         End Set
     End Property
     Property sBACSBeneficiary() As String Implements IMTANAM.sBACSBeneficiary
         Get
-            Return c.sBACSBeneficiary
+            Return dataClass.sBACSBeneficiary
         End Get
         Set(ByVal value As String)
-            c.sBACSBeneficiary = value
+            dataClass.sBACSBeneficiary = value
         End Set
     End Property
     Property sBACSBankName() As String Implements IMTANAM.sBACSBankName
         Get
-            Return c.sBACSBankName
+            Return dataClass.sBACSBankName
         End Get
         Set(ByVal value As String)
-            c.sBACSBankName = value
+            dataClass.sBACSBankName = value
         End Set
     End Property
     Property sBACSSortCode() As String Implements IMTANAM.sBACSSortCode
         Get
-            Return c.sBACSSortCode
+            Return dataClass.sBACSSortCode
         End Get
         Set(ByVal value As String)
-            c.sBACSSortCode = value
+            dataClass.sBACSSortCode = value
         End Set
     End Property
     Property sBACSBankAcct() As String Implements IMTANAM.sBACSBankAcct
         Get
-            Return c.sBACSBankAcct
+            Return dataClass.sBACSBankAcct
         End Get
         Set(ByVal value As String)
-            c.sBACSBankAcct = value
+            dataClass.sBACSBankAcct = value
         End Set
     End Property
     Property sBACSBuildSoc() As String Implements IMTANAM.sBACSBuildSoc
         Get
-            Return c.sBACSBuildSoc
+            Return dataClass.sBACSBuildSoc
         End Get
         Set(ByVal value As String)
-            c.sBACSBuildSoc = value
+            dataClass.sBACSBuildSoc = value
         End Set
     End Property
     Property sCCNum() As String Implements IMTANAM.sCCNum
         Get
-            Return c.sCCNum
+            Return dataClass.sCCNum
         End Get
         Set(ByVal value As String)
-            c.sCCNum = value
+            dataClass.sCCNum = value
         End Set
     End Property
     Property iCCIssMth() As Short Implements IMTANAM.iCCIssMth
         Get
-            Return c.iCCIssMth
+            Return dataClass.iCCIssMth
         End Get
         Set(ByVal value As Short)
-            c.iCCIssMth = value
+            dataClass.iCCIssMth = value
         End Set
     End Property
     Property iCCIssYear() As Short Implements IMTANAM.iCCIssYear
         Get
-            Return c.iCCIssYear
+            Return dataClass.iCCIssYear
         End Get
         Set(ByVal value As Short)
-            c.iCCIssYear = value
+            dataClass.iCCIssYear = value
         End Set
     End Property
     Property iCCExpMth() As Short Implements IMTANAM.iCCExpMth
         Get
-            Return c.iCCExpMth
+            Return dataClass.iCCExpMth
         End Get
         Set(ByVal value As Short)
-            c.iCCExpMth = value
+            dataClass.iCCExpMth = value
         End Set
     End Property
     Property iCCExpYear() As Short Implements IMTANAM.iCCExpYear
         Get
-            Return c.iCCExpYear
+            Return dataClass.iCCExpYear
         End Get
         Set(ByVal value As Short)
-            c.iCCExpYear = value
+            dataClass.iCCExpYear = value
         End Set
     End Property
     Property iCCIssueNo() As Short Implements IMTANAM.iCCIssueNo
         Get
-            Return c.iCCIssueNo
+            Return dataClass.iCCIssueNo
         End Get
         Set(ByVal value As Short)
-            c.iCCIssueNo = value
+            dataClass.iCCIssueNo = value
         End Set
     End Property
     Property sCCType() As String Implements IMTANAM.sCCType
         Get
-            Return c.sCCType
+            Return dataClass.sCCType
         End Get
         Set(ByVal value As String)
-            c.sCCType = value
+            dataClass.sCCType = value
         End Set
     End Property
     Property sCCName() As String Implements IMTANAM.sCCName
         Get
-            Return c.sCCName
+            Return dataClass.sCCName
         End Get
         Set(ByVal value As String)
-            c.sCCName = value
+            dataClass.sCCName = value
         End Set
     End Property
     Property sCCCName() As String Implements IMTANAM.sCCCName
         Get
-            Return c.sCCCName
+            Return dataClass.sCCCName
         End Get
         Set(ByVal value As String)
-            c.sCCCName = value
+            dataClass.sCCCName = value
         End Set
     End Property
     Property sCCAddr(x As Integer) As String Implements IMTANAM.sCCAddr
         Get
-            Return c.sCCAddr(x)
+            Return dataClass.sCCAddr(x)
         End Get
         Set(ByVal value As String)
-            c.sCCAddr(x) = value
+            dataClass.sCCAddr(x) = value
         End Set
     End Property
     Property sCCPostCode() As String Implements IMTANAM.sCCPostCode
         Get
-            Return c.sCCPostCode
+            Return dataClass.sCCPostCode
         End Get
         Set(ByVal value As String)
-            c.sCCPostCode = value
+            dataClass.sCCPostCode = value
         End Set
     End Property
     Property sCCCountry() As String Implements IMTANAM.sCCCountry
         Get
-            Return c.sCCCountry
+            Return dataClass.sCCCountry
         End Get
         Set(ByVal value As String)
-            c.sCCCountry = value
+            dataClass.sCCCountry = value
         End Set
     End Property
     Property sDUNSNumber() As String Implements IMTANAM.sDUNSNumber
         Get
-            Return c.sDUNSNumber
+            Return dataClass.sDUNSNumber
         End Get
         Set(ByVal value As String)
-            c.sDUNSNumber = value
+            dataClass.sDUNSNumber = value
         End Set
     End Property
     Property iPLDefLeadTime() As Short Implements IMTANAM.iPLDefLeadTime
         Get
-            Return c.iPLDefLeadTime
+            Return dataClass.iPLDefLeadTime
         End Get
         Set(ByVal value As Short)
-            c.iPLDefLeadTime = value
+            dataClass.iPLDefLeadTime = value
         End Set
     End Property
     Property iSLDefDaysToPay() As Short Implements IMTANAM.iSLDefDaysToPay
         Get
-            Return c.iSLDefDaysToPay
+            Return dataClass.iSLDefDaysToPay
         End Get
         Set(ByVal value As Short)
-            c.iSLDefDaysToPay = value
+            dataClass.iSLDefDaysToPay = value
         End Set
     End Property
     Property iPLDefDaysToPay() As Short Implements IMTANAM.iPLDefDaysToPay
         Get
-            Return c.iPLDefDaysToPay
+            Return dataClass.iPLDefDaysToPay
         End Get
         Set(ByVal value As Short)
-            c.iPLDefDaysToPay = value
+            dataClass.iPLDefDaysToPay = value
         End Set
     End Property
     Property lSLVarNoteId() As Integer Implements IMTANAM.lSLVarNoteId
         Get
-            Return c.lSLVarNoteId
+            Return dataClass.lSLVarNoteId
         End Get
         Set(ByVal value As Integer)
-            c.lSLVarNoteId = value
+            dataClass.lSLVarNoteId = value
         End Set
     End Property
     Property lPLVarNoteId() As Integer Implements IMTANAM.lPLVarNoteId
         Get
-            Return c.lPLVarNoteId
+            Return dataClass.lPLVarNoteId
         End Get
         Set(ByVal value As Integer)
-            c.lPLVarNoteId = value
+            dataClass.lPLVarNoteId = value
         End Set
     End Property
     Property sSepaIbanGenerated() As String Implements IMTANAM.sSepaIbanGenerated
         Get
-            Return c.sSepaIbanGenerated
+            Return dataClass.sSepaIbanGenerated
         End Get
         Set(ByVal value As String)
-            c.sSepaIbanGenerated = value
+            dataClass.sSepaIbanGenerated = value
         End Set
     End Property
     Property sFlag(x As Integer) As String Implements IMTANAM.sFlag
         Get
-            Return c.sFlag(x)
+            Return dataClass.sFlag(x)
         End Get
         Set(ByVal value As String)
-            c.sFlag(x) = value
+            dataClass.sFlag(x) = value
         End Set
     End Property
     Property sSLIsCashOnlyAcct() As String Implements IMTANAM.sSLIsCashOnlyAcct
         Get
-            Return c.sSLIsCashOnlyAcct
+            Return dataClass.sSLIsCashOnlyAcct
         End Get
         Set(ByVal value As String)
-            c.sSLIsCashOnlyAcct = value
+            dataClass.sSLIsCashOnlyAcct = value
         End Set
     End Property
     Property sPLIsCashOnlyAcct() As String Implements IMTANAM.sPLIsCashOnlyAcct
         Get
-            Return c.sPLIsCashOnlyAcct
+            Return dataClass.sPLIsCashOnlyAcct
         End Get
         Set(ByVal value As String)
-            c.sPLIsCashOnlyAcct = value
+            dataClass.sPLIsCashOnlyAcct = value
         End Set
     End Property
     Property sIsVATRegd() As String Implements IMTANAM.sIsVATRegd
         Get
-            Return c.sIsVATRegd
+            Return dataClass.sIsVATRegd
         End Get
         Set(ByVal value As String)
-            c.sIsVATRegd = value
+            dataClass.sIsVATRegd = value
         End Set
     End Property
     Property sIsCIS() As String Implements IMTANAM.sIsCIS
         Get
-            Return c.sIsCIS
+            Return dataClass.sIsCIS
         End Get
         Set(ByVal value As String)
-            c.sIsCIS = value
+            dataClass.sIsCIS = value
         End Set
     End Property
     Property sSLAvgPmtDaysReset() As String Implements IMTANAM.sSLAvgPmtDaysReset
         Get
-            Return c.sSLAvgPmtDaysReset
+            Return dataClass.sSLAvgPmtDaysReset
         End Get
         Set(ByVal value As String)
-            c.sSLAvgPmtDaysReset = value
+            dataClass.sSLAvgPmtDaysReset = value
         End Set
     End Property
     Property sPLAvgPmtDaysReset() As String Implements IMTANAM.sPLAvgPmtDaysReset
         Get
-            Return c.sPLAvgPmtDaysReset
+            Return dataClass.sPLAvgPmtDaysReset
         End Get
         Set(ByVal value As String)
-            c.sPLAvgPmtDaysReset = value
+            dataClass.sPLAvgPmtDaysReset = value
         End Set
     End Property
     Property sEECCntryCode() As String Implements IMTANAM.sEECCntryCode
         Get
-            Return c.sEECCntryCode
+            Return dataClass.sEECCntryCode
         End Get
         Set(ByVal value As String)
-            c.sEECCntryCode = value
+            dataClass.sEECCntryCode = value
         End Set
     End Property
     Property sVATNum() As String Implements IMTANAM.sVATNum
         Get
-            Return c.sVATNum
+            Return dataClass.sVATNum
         End Get
         Set(ByVal value As String)
-            c.sVATNum = value
+            dataClass.sVATNum = value
         End Set
     End Property
     ''' <summary>
@@ -797,10 +797,10 @@ Public Class MTANAM
     ''' </summary>
     Property sSLCat() As String Implements IMTANAM.sSLCat
         Get
-            Return c.sSLCat
+            Return dataClass.sSLCat
         End Get
         Set(ByVal value As String)
-            c.sSLCat = value
+            dataClass.sSLCat = value
         End Set
     End Property
     ''' <summary>
@@ -808,42 +808,42 @@ Public Class MTANAM
     ''' </summary>
     Property sPLCat() As String Implements IMTANAM.sPLCat
         Get
-            Return c.sPLCat
+            Return dataClass.sPLCat
         End Get
         Set(ByVal value As String)
-            c.sPLCat = value
+            dataClass.sPLCat = value
         End Set
     End Property
     Property lDefPLExpAcc(x As Integer) As Integer Implements IMTANAM.lDefPLExpAcc
         Get
-            Return c.lDefPLExpAcc(x)
+            Return dataClass.lDefPLExpAcc(x)
         End Get
         Set(ByVal value As Integer)
-            c.lDefPLExpAcc(x) = value
+            dataClass.lDefPLExpAcc(x) = value
         End Set
     End Property
     Property lDefSLIncAcc(x As Integer) As Integer Implements IMTANAM.lDefSLIncAcc
         Get
-            Return c.lDefSLIncAcc(x)
+            Return dataClass.lDefSLIncAcc(x)
         End Get
         Set(ByVal value As Integer)
-            c.lDefSLIncAcc(x) = value
+            dataClass.lDefSLIncAcc(x) = value
         End Set
     End Property
     Property sDefPLExpDep(x As Integer) As String Implements IMTANAM.sDefPLExpDep
         Get
-            Return c.sDefPLExpDep(x)
+            Return dataClass.sDefPLExpDep(x)
         End Get
         Set(ByVal value As String)
-            c.sDefPLExpDep(x) = value
+            dataClass.sDefPLExpDep(x) = value
         End Set
     End Property
     Property sDefSLIncDep(x As Integer) As String Implements IMTANAM.sDefSLIncDep
         Get
-            Return c.sDefSLIncDep(x)
+            Return dataClass.sDefSLIncDep(x)
         End Get
         Set(ByVal value As String)
-            c.sDefSLIncDep(x) = value
+            dataClass.sDefSLIncDep(x) = value
         End Set
     End Property
     ''' <summary>
@@ -851,262 +851,262 @@ Public Class MTANAM
     ''' </summary>
     Property sMarketCode() As String Implements IMTANAM.sMarketCode
         Get
-            Return c.sMarketCode
+            Return dataClass.sMarketCode
         End Get
         Set(ByVal value As String)
-            c.sMarketCode = value
+            dataClass.sMarketCode = value
         End Set
     End Property
     ''' <summary>
-    ''' Year and Period are passed to c as given, so the valid combinations are whatever c's
+    ''' Year and Period are passed to dataClass as given, so the valid combinations are whatever dataClass's
     ''' sales table accepts. cCost and cPurch follow the same rule.
     ''' </summary>
     Property cSales(Year As elvaLixYear, Period As elvaLixPeriod) As <MarshalAs(UnmanagedType.Currency)> Decimal Implements IMTANAM.cSales
         Get
-            Return c.cSales(Year, Period)
+            Return dataClass.cSales(Year, Period)
         End Get
         Set(<MarshalAs(UnmanagedType.Currency)> ByVal value As Decimal)
-            c.cSales(Year, Period) = value
+            dataClass.cSales(Year, Period) = value
         End Set
     End Property
     Property cCost(Year As elvaLixYear, Period As elvaLixPeriod) As <MarshalAs(UnmanagedType.Currency)> Decimal Implements IMTANAM.cCost
         Get
-            Return c.cCost(Year, Period)
+            Return dataClass.cCost(Year, Period)
         End Get
         Set(<MarshalAs(UnmanagedType.Currency)> ByVal value As Decimal)
-            c.cCost(Year, Period) = value
+            dataClass.cCost(Year, Period) = value
         End Set
     End Property
     Property cPurch(Year As elvaLixYear, Period As elvaLixPeriod) As <MarshalAs(UnmanagedType.Currency)> Decimal Implements IMTANAM.cPurch
         Get
-            Return c.cPurch(Year, Period)
+            Return dataClass.cPurch(Year, Period)
         End Get
         Set(<MarshalAs(UnmanagedType.Currency)> ByVal value As Decimal)
-            c.cPurch(Year, Period) = value
+            dataClass.cPurch(Year, Period) = value
         End Set
     End Property
     Property cSLYtdSales() As <MarshalAs(UnmanagedType.Currency)> Decimal Implements IMTANAM.cSLYtdSales
         Get
-            Return c.cSLYtdSales
+            Return dataClass.cSLYtdSales
         End Get
         Set(<MarshalAs(UnmanagedType.Currency)> ByVal value As Decimal)
-            c.cSLYtdSales = value
+            dataClass.cSLYtdSales = value
         End Set
     End Property
     Property cSLYtdCost() As <MarshalAs(UnmanagedType.Currency)> Decimal Implements IMTANAM.cSLYtdCost
         Get
-            Return c.cSLYtdCost
+            Return dataClass.cSLYtdCost
         End Get
         Set(<MarshalAs(UnmanagedType.Currency)> ByVal value As Decimal)
-            c.cSLYtdCost = value
+            dataClass.cSLYtdCost = value
         End Set
     End Property
     Property cPLYtdPurch() As <MarshalAs(UnmanagedType.Currency)> Decimal Implements IMTANAM.cPLYtdPurch
         Get
-            Return c.cPLYtdPurch
+            Return dataClass.cPLYtdPurch
         End Get
         Set(<MarshalAs(UnmanagedType.Currency)> ByVal value As Decimal)
-            c.cPLYtdPurch = value
+            dataClass.cPLYtdPurch = value
         End Set
     End Property
     Property sLastUsedCurrency() As String Implements IMTANAM.sLastUsedCurrency
         Get
-            Return c.sLastUsedCurrency
+            Return dataClass.sLastUsedCurrency
         End Get
         Set(ByVal value As String)
-            c.sLastUsedCurrency = value
+            dataClass.sLastUsedCurrency = value
         End Set
     End Property
     Property sLastProtxTrxId() As String Implements IMTANAM.sLastProtxTrxId
         Get
-            Return c.sLastProtxTrxId
+            Return dataClass.sLastProtxTrxId
         End Get
         Set(ByVal value As String)
-            c.sLastProtxTrxId = value
+            dataClass.sLastProtxTrxId = value
         End Set
     End Property
     Property sLastProtxTrxCardNo() As String Implements IMTANAM.sLastProtxTrxCardNo
         Get
-            Return c.sLastProtxTrxCardNo
+            Return dataClass.sLastProtxTrxCardNo
         End Get
         Set(ByVal value As String)
-            c.sLastProtxTrxCardNo = value
+            dataClass.sLastProtxTrxCardNo = value
         End Set
     End Property
     Property sBACSBIC() As String Implements IMTANAM.sBACSBIC
         Get
-            Return c.sBACSBIC
+            Return dataClass.sBACSBIC
         End Get
         Set(ByVal value As String)
-            c.sBACSBIC = value
+            dataClass.sBACSBIC = value
         End Set
     End Property
     Property sBACSIBAN() As String Implements IMTANAM.sBACSIBAN
         Get
-            Return c.sBACSIBAN
+            Return dataClass.sBACSIBAN
         End Get
         Set(ByVal value As String)
-            c.sBACSIBAN = value
+            dataClass.sBACSIBAN = value
         End Set
     End Property
     Property sAgedDebtFollowUpReqd() As String Implements IMTANAM.sAgedDebtFollowUpReqd
         Get
-            Return c.sAgedDebtFollowUpReqd
+            Return dataClass.sAgedDebtFollowUpReqd
         End Get
         Set(ByVal value As String)
-            c.sAgedDebtFollowUpReqd = value
+            dataClass.sAgedDebtFollowUpReqd = value
         End Set
     End Property
     Property sAgedDebtFollowUpType() As String Implements IMTANAM.sAgedDebtFollowUpType
         Get
-            Return c.sAgedDebtFollowUpType
+            Return dataClass.sAgedDebtFollowUpType
         End Get
         Set(ByVal value As String)
-            c.sAgedDebtFollowUpType = value
+            dataClass.sAgedDebtFollowUpType = value
         End Set
     End Property
     Property sAgedDebtFollowUpRef() As String Implements IMTANAM.sAgedDebtFollowUpRef
         Get
-            Return c.sAgedDebtFollowUpRef
+            Return dataClass.sAgedDebtFollowUpRef
         End Get
         Set(ByVal value As String)
-            c.sAgedDebtFollowUpRef = value
+            dataClass.sAgedDebtFollowUpRef = value
         End Set
     End Property
     Property dAgedDebtFollowUpDate() As Integer Implements IMTANAM.dAgedDebtFollowUpDate
         Get
-            Return c.dAgedDebtFollowUpDate
+            Return dataClass.dAgedDebtFollowUpDate
         End Get
         Set(ByVal value As Integer)
-            c.dAgedDebtFollowUpDate = value
+            dataClass.dAgedDebtFollowUpDate = value
         End Set
     End Property
     Property sAgedDebtDoNotContact() As String Implements IMTANAM.sAgedDebtDoNotContact
         Get
-            Return c.sAgedDebtDoNotContact
+            Return dataClass.sAgedDebtDoNotContact
         End Get
         Set(ByVal value As String)
-            c.sAgedDebtDoNotContact = value
+            dataClass.sAgedDebtDoNotContact = value
         End Set
     End Property
     Property sInactiveSL() As String Implements IMTANAM.sInactiveSL
         Get
-            Return c.sInactiveSL
+            Return dataClass.sInactiveSL
         End Get
         Set(ByVal value As String)
-            c.sInactiveSL = value
+            dataClass.sInactiveSL = value
         End Set
     End Property
     Property sInactivePL() As String Implements IMTANAM.sInactivePL
         Get
-            Return c.sInactivePL
+            Return dataClass.sInactivePL
         End Get
         Set(ByVal value As String)
-            c.sInactivePL = value
+            dataClass.sInactivePL = value
         End Set
     End Property
     Property sChargeODueInterest() As String Implements IMTANAM.sChargeODueInterest
         Get
-            Return c.sChargeODueInterest
+            Return dataClass.sChargeODueInterest
         End Get
         Set(ByVal value As String)
-            c.sChargeODueInterest = value
+            dataClass.sChargeODueInterest = value
         End Set
     End Property
     Property iCreditTerms() As Short Implements IMTANAM.iCreditTerms
         Get
-            Return c.iCreditTerms
+            Return dataClass.iCreditTerms
         End Get
         Set(ByVal value As Short)
-            c.iCreditTerms = value
+            dataClass.iCreditTerms = value
         End Set
     End Property
     Property sSLDefaultDelCode() As String Implements IMTANAM.sSLDefaultDelCode
         Get
-            Return c.sSLDefaultDelCode
+            Return dataClass.sSLDefaultDelCode
         End Get
         Set(ByVal value As String)
-            c.sSLDefaultDelCode = value
+            dataClass.sSLDefaultDelCode = value
         End Set
     End Property
     Property sSuppRefForUs() As String Implements IMTANAM.sSuppRefForUs
         Get
-            Return c.sSuppRefForUs
+            Return dataClass.sSuppRefForUs
         End Get
         Set(ByVal value As String)
-            c.sSuppRefForUs = value
+            dataClass.sSuppRefForUs = value
         End Set
     End Property
     Property iSLDefPmtMethod() As Short Implements IMTANAM.iSLDefPmtMethod
         Get
-            Return c.iSLDefPmtMethod
+            Return dataClass.iSLDefPmtMethod
         End Get
         Set(ByVal value As Short)
-            c.iSLDefPmtMethod = value
+            dataClass.iSLDefPmtMethod = value
         End Set
     End Property
     Property iPLDefPmtMethod() As Short Implements IMTANAM.iPLDefPmtMethod
         Get
-            Return c.iPLDefPmtMethod
+            Return dataClass.iPLDefPmtMethod
         End Get
         Set(ByVal value As Short)
-            c.iPLDefPmtMethod = value
+            dataClass.iPLDefPmtMethod = value
         End Set
     End Property
     Property sSLMobileNo(x As Integer) As String Implements IMTANAM.sSLMobileNo
         Get
-            Return c.sSLMobileNo(x)
+            Return dataClass.sSLMobileNo(x)
         End Get
         Set(ByVal value As String)
-            c.sSLMobileNo(x) = value
+            dataClass.sSLMobileNo(x) = value
         End Set
     End Property
     Property sPLMobileNo(x As Integer) As String Implements IMTANAM.sPLMobileNo
         Get
-            Return c.sPLMobileNo(x)
+            Return dataClass.sPLMobileNo(x)
         End Get
         Set(ByVal value As String)
-            c.sPLMobileNo(x) = value
+            dataClass.sPLMobileNo(x) = value
         End Set
     End Property
     Property sSLSkypeName(x As Integer) As String Implements IMTANAM.sSLSkypeName
         Get
-            Return c.sSLSkypeName(x)
+            Return dataClass.sSLSkypeName(x)
         End Get
         Set(ByVal value As String)
-            c.sSLSkypeName(x) = value
+            dataClass.sSLSkypeName(x) = value
         End Set
     End Property
     Property sPLSkypeName(x As Integer) As String Implements IMTANAM.sPLSkypeName
         Get
-            Return c.sPLSkypeName(x)
+            Return dataClass.sPLSkypeName(x)
         End Get
         Set(ByVal value As String)
-            c.sPLSkypeName(x) = value
+            dataClass.sPLSkypeName(x) = value
         End Set
     End Property
     Property sSLTelExt(x As Integer) As String Implements IMTANAM.sSLTelExt
         Get
-            Return c.sSLTelExt(x)
+            Return dataClass.sSLTelExt(x)
         End Get
         Set(ByVal value As String)
-            c.sSLTelExt(x) = value
+            dataClass.sSLTelExt(x) = value
         End Set
     End Property
     Property sPLTelExt(x As Integer) As String Implements IMTANAM.sPLTelExt
         Get
-            Return c.sPLTelExt(x)
+            Return dataClass.sPLTelExt(x)
         End Get
         Set(ByVal value As String)
-            c.sPLTelExt(x) = value
+            dataClass.sPLTelExt(x) = value
         End Set
     End Property
     Property dtLastUpdated() As Double Implements IMTANAM.dtLastUpdated
         Get
-            Return c.dtLastUpdated
+            Return dataClass.dtLastUpdated
         End Get
         Set(ByVal value As Double)
-            c.dtLastUpdated = value
+            dataClass.dtLastUpdated = value
         End Set
     End Property
     ''' <summary>
@@ -1114,89 +1114,89 @@ Public Class MTANAM
     ''' </summary>
     Property lUniqueID() As Integer Implements IMTANAM.lUniqueID
         Get
-            Return c.lUniqueID
+            Return dataClass.lUniqueID
         End Get
         Set(ByVal value As Integer)
-            c.lUniqueID = value
+            dataClass.lUniqueID = value
         End Set
     End Property
 
     ''' <summary>
-    ''' t does all table access, and c holds the current record. c is Friend so that
-    ''' InsertFromSimilarTable can read the c of another instance.
+    ''' engine does all table access, and dataClass holds the current record. dataClass is Friend so that
+    ''' InsertFromSimilarTable can read the dataClass of another instance.
     ''' </summary>
-    Private t As cBtrApi
-    Friend c As cMTANAM
+    Private engine As cBtrApi
+    Friend dataClass As cMTANAM
     ''' <summary>
-    ''' c is taken from t at construction, so the properties are usable before any find. Any
+    ''' dataClass is taken from engine at construction, so the properties are usable before any find. Any
     ''' exception from creating cBtrApi or from GetDataClass reaches the caller, and no instance
     ''' is returned.
     ''' </summary>
     Public Sub New()
         Try
-            t = New cBtrApi
-            c = t.GetDataClass
+            engine = New cBtrApi
+            dataClass = engine.GetDataClass
         Catch ex As Exception
             Throw ex
         End Try
     End Sub
 
     ''' <summary>
-    ''' Returns True only when the record length t reports equals c.DataLen. For example, 1024
-    ''' against 1000 gives False, which means c's layout and the table's records differ in size.
+    ''' Returns True only when the record length engine reports equals dataClass.DataLen. For example, 1024
+    ''' against 1000 gives False, which means dataClass's layout and the table's records differ in size.
     ''' </summary>
     Public Function RecordLengthIsValid() As Boolean Implements IMTANAM.RecordLengthIsValid
-        RecordLengthIsValid = (t.Length = c.DataLen)
+        RecordLengthIsValid = (engine.Length = dataClass.DataLen)
     End Function
     Public Function GetLastError() As Integer Implements IMTANAM.GetLastError
-        GetLastError = t.GetLastError
+        GetLastError = engine.GetLastError
     End Function
 
     ''' <summary>
-    ''' The copy is built by its own constructor, so it has its own t and c and is not opened
+    ''' The copy is built by its own constructor, so it has its own engine and dataClass and is not opened
     ''' here. Call Open on it before any search, find or write. The record data comes from this
-    ''' instance's c.Data.
+    ''' instance's dataClass.Data.
     ''' </summary>
     Public Function Clone() As IMTANAM Implements IMTANAM.Clone
         Dim returnVal As New MTANAM()
-        returnVal.c.Data.Clone(c.Data)
+        returnVal.dataClass.Data.Clone(dataClass.Data)
 
         Return returnVal
     End Function
 
     ''' <summary>
-    ''' CRC is taken from c, the current data class, not from t.
+    ''' CRC is taken from dataClass, the current data class, not from engine.
     ''' </summary>
     Public Function CRC() As Integer Implements IMTANAM.CRC
-        CRC = c.CRC
+        CRC = dataClass.CRC
     End Function
     Public ReadOnly Property TableName As String Implements IMTANAM.TableName
         Get
-            TableName = t.TableName
+            TableName = engine.TableName
         End Get
     End Property
     Public ReadOnly Property Count() As Integer Implements IMTANAM.Count
         Get
-            Count = t.Count
+            Count = engine.Count
         End Get
     End Property
     Public ReadOnly Property Length As Integer Implements IMTANAM.Length
         Get
-            Length = t.Length
+            Length = engine.Length
         End Get
     End Property
     Public Function ReIndex() As Boolean Implements IMTANAM.ReIndex
-        ReIndex = t.ReIndex
+        ReIndex = engine.ReIndex
     End Function
     ''' <summary>
-    ''' FileName, OpenMode and TrxID are passed to t as given. The defaults are a normal open
+    ''' FileName, OpenMode and TrxID are passed to engine as given. The defaults are a normal open
     ''' with no transaction.
     ''' </summary>
     Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As btrCoreDLL.btrOpen = btrCoreDLL.btrOpen.Normal, Optional ByVal TrxID As btrCoreDLL.eTrxIDs = btrCoreDLL.eTrxIDs.eTrxNone) As Boolean Implements IMTANAM.Open
-        t.Open(DataPath, FileName, OpenMode, TrxID)
+        engine.Open(DataPath, FileName, OpenMode, TrxID)
     End Function
     Public Function Close() As Boolean Implements IMTANAM.Close
-        Close = t.Close
+        Close = engine.Close
     End Function
 
     ''' <summary>
@@ -1205,198 +1205,198 @@ Public Class MTANAM
     ''' rule.
     ''' </summary>
     Public Sub SearchByKey0(ByVal sSLCode As String) Implements IMTANAM.SearchByKey0
-        ' None of the search methods touch c, so the properties still show the previous record
+        ' None of the search methods touch dataClass, so the properties still show the previous record
         ' until one of the Find methods runs.
-        t.SearchByKey0(sSLCode)
+        engine.SearchByKey0(sSLCode)
     End Sub
     Public Sub SearchBySLCode(ByVal sSLCode As String) Implements IMTANAM.SearchBySLCode
-        t.SearchByKey0(sSLCode)
+        engine.SearchByKey0(sSLCode)
     End Sub
     Public Sub PopulateKey0() Implements IMTANAM.PopulateKey0
-        t.PopulateKey0()
+        engine.PopulateKey0()
     End Sub
     Public Sub SearchByKey1(ByVal sPLCode As String) Implements IMTANAM.SearchByKey1
-        t.SearchByKey1(sPLCode)
+        engine.SearchByKey1(sPLCode)
     End Sub
     Public Sub SearchByPLCode(ByVal sPLCode As String) Implements IMTANAM.SearchByPLCode
-        t.SearchByKey1(sPLCode)
+        engine.SearchByKey1(sPLCode)
     End Sub
     Public Sub PopulateKey1() Implements IMTANAM.PopulateKey1
-        t.PopulateKey1()
+        engine.PopulateKey1()
     End Sub
     Public Sub SearchByKey2(ByVal sSLPostCode As String) Implements IMTANAM.SearchByKey2
-        t.SearchByKey2(sSLPostCode)
+        engine.SearchByKey2(sSLPostCode)
     End Sub
     Public Sub SearchBySLPostCode(ByVal sSLPostCode As String) Implements IMTANAM.SearchBySLPostCode
-        t.SearchByKey2(sSLPostCode)
+        engine.SearchByKey2(sSLPostCode)
     End Sub
     Public Sub PopulateKey2() Implements IMTANAM.PopulateKey2
-        t.PopulateKey2()
+        engine.PopulateKey2()
     End Sub
     Public Sub SearchByKey3(ByVal sPLPostCode As String) Implements IMTANAM.SearchByKey3
-        t.SearchByKey3(sPLPostCode)
+        engine.SearchByKey3(sPLPostCode)
     End Sub
     Public Sub SearchByPLPostCode(ByVal sPLPostCode As String) Implements IMTANAM.SearchByPLPostCode
-        t.SearchByKey3(sPLPostCode)
+        engine.SearchByKey3(sPLPostCode)
     End Sub
     Public Sub PopulateKey3() Implements IMTANAM.PopulateKey3
-        t.PopulateKey3()
+        engine.PopulateKey3()
     End Sub
     ''' <summary>
     ''' Argument order follows the key: category first, then code. Swapping them searches with
     ''' the wrong values in each part.
     ''' </summary>
     Public Sub SearchByKey4(ByVal sSLCat As String, ByVal sSLCode As String) Implements IMTANAM.SearchByKey4
-        t.SearchByKey4(sSLCat, sSLCode)
+        engine.SearchByKey4(sSLCat, sSLCode)
     End Sub
     Public Sub SearchBySLCatSLCode(ByVal sSLCat As String, ByVal sSLCode As String) Implements IMTANAM.SearchBySLCatSLCode
-        t.SearchByKey4(sSLCat, sSLCode)
+        engine.SearchByKey4(sSLCat, sSLCode)
     End Sub
     Public Sub PopulateKey4() Implements IMTANAM.PopulateKey4
-        t.PopulateKey4()
+        engine.PopulateKey4()
     End Sub
     ''' <summary>
     ''' The salesperson comes first and the sales code second, matching key 5.
     ''' </summary>
     Public Sub SearchByKey5(ByVal sSalesPerson As String, ByVal sSLCode As String) Implements IMTANAM.SearchByKey5
-        t.SearchByKey5(sSalesPerson, sSLCode)
+        engine.SearchByKey5(sSalesPerson, sSLCode)
     End Sub
     Public Sub SearchBySalesPersonSLCode(ByVal sSalesPerson As String, ByVal sSLCode As String) Implements IMTANAM.SearchBySalesPersonSLCode
-        t.SearchByKey5(sSalesPerson, sSLCode)
+        engine.SearchByKey5(sSalesPerson, sSLCode)
     End Sub
     Public Sub PopulateKey5() Implements IMTANAM.PopulateKey5
-        t.PopulateKey5()
+        engine.PopulateKey5()
     End Sub
     ''' <summary>
     ''' The market code comes first and the sales code second, matching key 6.
     ''' </summary>
     Public Sub SearchByKey6(ByVal sMarketCode As String, ByVal sSLCode As String) Implements IMTANAM.SearchByKey6
-        t.SearchByKey6(sMarketCode, sSLCode)
+        engine.SearchByKey6(sMarketCode, sSLCode)
     End Sub
     Public Sub SearchByMarketCodeSLCode(ByVal sMarketCode As String, ByVal sSLCode As String) Implements IMTANAM.SearchByMarketCodeSLCode
-        t.SearchByKey6(sMarketCode, sSLCode)
+        engine.SearchByKey6(sMarketCode, sSLCode)
     End Sub
     Public Sub PopulateKey6() Implements IMTANAM.PopulateKey6
-        t.PopulateKey6()
+        engine.PopulateKey6()
     End Sub
     ''' <summary>
     ''' The purchase category comes first and the purchase code second, matching key 7.
     ''' </summary>
     Public Sub SearchByKey7(ByVal sPLCat As String, ByVal sPLCode As String) Implements IMTANAM.SearchByKey7
-        t.SearchByKey7(sPLCat, sPLCode)
+        engine.SearchByKey7(sPLCat, sPLCode)
     End Sub
     Public Sub SearchByPLCatPLCode(ByVal sPLCat As String, ByVal sPLCode As String) Implements IMTANAM.SearchByPLCatPLCode
-        t.SearchByKey7(sPLCat, sPLCode)
+        engine.SearchByKey7(sPLCat, sPLCode)
     End Sub
     Public Sub PopulateKey7() Implements IMTANAM.PopulateKey7
-        t.PopulateKey7()
+        engine.PopulateKey7()
     End Sub
     Public Sub SearchByKey8(ByVal sName As String) Implements IMTANAM.SearchByKey8
-        t.SearchByKey8(sName)
+        engine.SearchByKey8(sName)
     End Sub
     Public Sub SearchByName(ByVal sName As String) Implements IMTANAM.SearchByName
-        t.SearchByKey8(sName)
+        engine.SearchByKey8(sName)
     End Sub
     Public Sub PopulateKey8() Implements IMTANAM.PopulateKey8
-        t.PopulateKey8()
+        engine.PopulateKey8()
     End Sub
     ''' <summary>
     ''' This is the only search taking an Integer, because key 9 is built on lUniqueID.
     ''' </summary>
     Public Sub SearchByKey9(ByVal lUniqueID As Integer) Implements IMTANAM.SearchByKey9
-        t.SearchByKey9(lUniqueID)
+        engine.SearchByKey9(lUniqueID)
     End Sub
     Public Sub SearchByUniqueID(ByVal lUniqueID As Integer) Implements IMTANAM.SearchByUniqueID
-        t.SearchByKey9(lUniqueID)
+        engine.SearchByKey9(lUniqueID)
     End Sub
     Public Sub PopulateKey9() Implements IMTANAM.PopulateKey9
-        t.PopulateKey9()
+        engine.PopulateKey9()
     End Sub
     ''' <summary>
-    ''' c is replaced with t's data class after the move whether the find returned True or
-    ''' False. Property values set before a find are therefore not carried into c afterwards, so
-    ''' set fields only after positioning. Code that holds its own reference to c should fetch
+    ''' dataClass is replaced with engine's data class after the move whether the find returned True or
+    ''' False. Property values set before a find are therefore not carried into dataClass afterwards, so
+    ''' set fields only after positioning. Code that holds its own reference to dataClass should fetch
     ''' it again.
     ''' </summary>
     Public Function FindLessOrEqual(Optional ByVal LockType As btrCoreDLL.btrLock = btrCoreDLL.btrLock.None) As Boolean Implements IMTANAM.FindLessOrEqual
         ' LockType defaults to None, so the record is read without a lock unless the caller
         ' asks for one. The same default applies to every Find method below.
-        FindLessOrEqual = t.FindLessOrEqual(LockType)
-        c = t.GetDataClass
+        FindLessOrEqual = engine.FindLessOrEqual(LockType)
+        dataClass = engine.GetDataClass
     End Function
     Public Function FindLessThan(Optional ByVal LockType As btrCoreDLL.btrLock = btrCoreDLL.btrLock.None) As Boolean Implements IMTANAM.FindLessThan
-        FindLessThan = t.FindLessThan(LockType)
-        c = t.GetDataClass
+        FindLessThan = engine.FindLessThan(LockType)
+        dataClass = engine.GetDataClass
     End Function
     ''' <summary>
-    ''' Like every Find method, this reloads c after the call so the properties reflect t's
+    ''' Like every Find method, this reloads dataClass after the call so the properties reflect engine's
     ''' position.
     ''' </summary>
     Public Function FindLast(Optional ByVal LockType As btrCoreDLL.btrLock = btrCoreDLL.btrLock.None) As Boolean Implements IMTANAM.FindLast
-        FindLast = t.FindLast(LockType)
-        c = t.GetDataClass
+        FindLast = engine.FindLast(LockType)
+        dataClass = engine.GetDataClass
     End Function
     Public Function FindPrevious(Optional ByVal LockType As btrCoreDLL.btrLock = btrCoreDLL.btrLock.None) As Boolean Implements IMTANAM.FindPrevious
-        FindPrevious = t.FindPrevious(LockType)
-        c = t.GetDataClass
+        FindPrevious = engine.FindPrevious(LockType)
+        dataClass = engine.GetDataClass
     End Function
     Public Function FindExact(Optional ByVal LockType As btrCoreDLL.btrLock = btrCoreDLL.btrLock.None) As Boolean Implements IMTANAM.FindExact
-        FindExact = t.FindExact(LockType)
-        c = t.GetDataClass
+        FindExact = engine.FindExact(LockType)
+        dataClass = engine.GetDataClass
     End Function
     Public Function FindNext(Optional ByVal LockType As btrCoreDLL.btrLock = btrCoreDLL.btrLock.None) As Boolean Implements IMTANAM.FindNext
-        FindNext = t.FindNext(LockType)
-        c = t.GetDataClass
+        FindNext = engine.FindNext(LockType)
+        dataClass = engine.GetDataClass
     End Function
     Public Function FindFirst(Optional ByVal LockType As btrCoreDLL.btrLock = btrCoreDLL.btrLock.None) As Boolean Implements IMTANAM.FindFirst
-        FindFirst = t.FindFirst(LockType)
-        c = t.GetDataClass
+        FindFirst = engine.FindFirst(LockType)
+        dataClass = engine.GetDataClass
     End Function
     ''' <summary>
-    ''' The result is returned as t gives it. c is refreshed even when no record was found.
+    ''' The result is returned as engine gives it. dataClass is refreshed even when no record was found.
     ''' </summary>
     Public Function FindNearest(Optional ByVal LockType As btrCoreDLL.btrLock = btrCoreDLL.btrLock.None) As Boolean Implements IMTANAM.FindNearest
-        FindNearest = t.FindNearest(LockType)
-        c = t.GetDataClass
+        FindNearest = engine.FindNearest(LockType)
+        dataClass = engine.GetDataClass
     End Function
 
     ''' <summary>
-    ''' Unlike Insert and the Find methods, Update does not reload c afterwards. c keeps
+    ''' Unlike Insert and the Find methods, Update does not reload dataClass afterwards. dataClass keeps
     ''' whatever object it held before the call.
     ''' </summary>
     Public Function Update() As Boolean Implements IMTANAM.Update
-        Update = t.Update
+        Update = engine.Update
     End Function
     Public Function Insert() As Boolean Implements IMTANAM.Insert
         ' Insert goes through the same path as copying from another instance, with this
-        ' instance as the source. Its own values therefore go through Table.c.Clone as well.
+        ' instance as the source. Its own values therefore go through Table.dataClass.Clone as well.
         Insert = InsertFromSimilarTable(Me)
     End Function
     ''' <summary>
-    ''' Table may have been built against an older field layout. That is why c is reloaded from
-    ''' t after the insert instead of keeping the object that was sent.
+    ''' Table may have been built against an older field layout. That is why dataClass is reloaded from
+    ''' engine after the insert instead of keeping the object that was sent.
     ''' </summary>
     Public Function InsertFromSimilarTable(Table As MTANAM) As Boolean Implements IMTANAM.InsertFromSimilarTable
-        ' t is given what Table.c.Clone returns, not Table.c itself. The data class t holds
-        ' for the insert is therefore not the source instance's c object.
-        t.SetDataClass(Table.c.Clone)
-        ' The result of t.Insert is returned unchanged, but c is reloaded below whether or not
-        ' the insert succeeded. GetLastError gives t's last status when this returns False.
-        InsertFromSimilarTable = t.Insert
+        ' engine is given what Table.dataClass.Clone returns, not Table.dataClass itself. The data class engine holds
+        ' for the insert is therefore not the source instance's dataClass object.
+        engine.SetDataClass(Table.dataClass.Clone)
+        ' The result of engine.Insert is returned unchanged, but dataClass is reloaded below whether or not
+        ' the insert succeeded. GetLastError gives engine's last status when this returns False.
+        InsertFromSimilarTable = engine.Insert
 
         'We need to get back the data inserted however we have to take into consderation that the
         'data to add could be from a class declared with an old field layout so we need to make sure
         'that we only copy back what is in this objects datalayout and not the data layout that 'we just
         'sent, otherwise data of the wrong format will be returned and thus throw a cast error :o)
-        c = t.GetDataClass
+        dataClass = engine.GetDataClass
     End Function
 
     ''' <summary>
-    ''' Zap is passed straight to t. c is not reloaded here, so the properties keep showing the
+    ''' Zap is passed straight to engine. dataClass is not reloaded here, so the properties keep showing the
     ''' record held before the call.
     ''' </summary>
     Public Function Zap() As Boolean Implements IMTANAM.Zap
-        Zap = t.Zap
+        Zap = engine.Zap
     End Function
 
 End Class
