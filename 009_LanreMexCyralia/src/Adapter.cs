@@ -197,21 +197,21 @@ namespace LanreMex.Cyralia
                 // queries below run against the active company.
                 List<VATPeriod> vatPeriods = new List<VATPeriod>();
                 CompanyDetail comp = null;
-                BaseTypeProxy proxy3 = TaxAccountPeriod.FetchProxy();
-                EntityCollection entities3 = proxy3.CreateCollection();
+                BaseTypeProxy periodProxy = TaxAccountPeriod.FetchProxy();
+                EntityCollection taxPeriods = periodProxy.CreateCollection();
 
                 // Set the Max record filter to 4 records, TaxAccountPeriod.
-                entities3.Max = 4;
+                taxPeriods.Max = 4;
 
                 // Set the filter to pick up records with a status ID of 0
-                entities3.Filters.Add(new Filter("StatusID", 0));
+                taxPeriods.Filters.Add(new Filter("StatusID", 0));
 
                 // Set a default sort on EndDate descending
-                entities3.Sorts.Add(new Sort("EndDate", false));
+                taxPeriods.Sorts.Add(new Sort("EndDate", false));
 
                 // Periods come back newest first: at most four, and only those whose StatusID is
                 // 0.
-                foreach (TaxAccountPeriod taxPeriod in entities3)
+                foreach (TaxAccountPeriod taxPeriod in taxPeriods)
                 {
                     VATPeriod vat = new VATPeriod();
                     vat.Identifier = taxPeriod.ID;
@@ -271,8 +271,8 @@ namespace LanreMex.Cyralia
 
                 // Call the build VAT Return method
                 VATReturn vatReturn = null;
-                BaseTypeProxy proxy2 = VATReturn.FetchProxy();
-                vatReturn = proxy2.CreateItem() as VATReturn;
+                BaseTypeProxy vatReturnProxy = VATReturn.FetchProxy();
+                vatReturn = vatReturnProxy.CreateItem() as VATReturn;
 
                 // BuildVATReturn must run before the boxes are read, because it fills them from
                 // the chosen period.
