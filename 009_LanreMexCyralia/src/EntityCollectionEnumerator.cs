@@ -26,12 +26,12 @@ namespace LanreMex.Cyralia
             {
                 EntityObject current = null;
 
-                object ret = this.NativeEnumerator.Current;
-                if (ret != null)
+                object nativeItem = this.NativeEnumerator.Current;
+                if (nativeItem != null)
                 {
                     // A fresh wrapper is made on every read of Current, so two reads of the same
                     // element give two different objects. A null native item comes back as null.
-                    current = this.Proxy.CreateItem(ret);
+                    current = this.Proxy.CreateItem(nativeItem);
                 }
 
                 return current;

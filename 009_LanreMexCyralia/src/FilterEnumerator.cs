@@ -23,11 +23,11 @@ namespace LanreMex.Cyralia
             {
                 Filter current = null;
 
-                object ret = this.NativeEnumerator.Current;
-                if (ret != null)
+                object nativeItem = this.NativeEnumerator.Current;
+                if (nativeItem != null)
                 {
                     // A new wrapper is made on each read. Null native entries come back as null.
-                    current = new Filter(ret);
+                    current = new Filter(nativeItem);
                 }
 
                 return current;
