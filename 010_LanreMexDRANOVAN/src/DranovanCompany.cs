@@ -229,40 +229,40 @@ namespace LanreMex.DRANOVAN
             var iStartDate = DranovanHelper.GetDranovanDate(vatPeriod.StartDate);
             var iEndDate = DranovanHelper.GetDranovanDate(vatPeriod.EndDate);
 
-            IMTAVATRT vatRates = new MTAVATRT();
+            IMTAVATRT vatReturns = new MTAVATRT();
             try
             {
-                vatRates.Open(_dataPath, "", btrOpen.Normal, eTrxIDs.eTrxNone);
-                vatRates.SearchByKey1(string.Empty);
-                var found = vatRates.FindFirst(btrLock.None);
+                vatReturns.Open(_dataPath, "", btrOpen.Normal, eTrxIDs.eTrxNone);
+                vatReturns.SearchByKey1(string.Empty);
+                var found = vatReturns.FindFirst(btrLock.None);
                 while (found)
                 {
-                    if (vatRates.sVATCancelled == "Y" || vatRates.sRefNum.Length <= 0 ||
-                        vatRates.dStartDate != iStartDate ||
-                        vatRates.dEndDate != iEndDate)
+                    if (vatReturns.sVATCancelled == "Y" || vatReturns.sRefNum.Length <= 0 ||
+                        vatReturns.dStartDate != iStartDate ||
+                        vatReturns.dEndDate != iEndDate)
                     {
-                        found = vatRates.FindNext(btrLock.None);
+                        found = vatReturns.FindNext(btrLock.None);
                         continue;
                     }
 
                     // Only the first matching record is used; any later duplicates for the same
                     // dates are ignored.
-                    companyVatReturns.Box1 = vatRates.get_cVATValuesSubmitted(1);
-                    companyVatReturns.Box2 = vatRates.get_cVATValuesSubmitted(2);
-                    companyVatReturns.Box3 = vatRates.get_cVATValuesSubmitted(3);
-                    companyVatReturns.Box4 = vatRates.get_cVATValuesSubmitted(4);
-                    companyVatReturns.Box5 = vatRates.get_cVATValuesSubmitted(5);
-                    companyVatReturns.Box6 = vatRates.get_cVATValuesSubmitted(6);
-                    companyVatReturns.Box7 = vatRates.get_cVATValuesSubmitted(7);
-                    companyVatReturns.Box8 = vatRates.get_cVATValuesSubmitted(8);
-                    companyVatReturns.Box9 = vatRates.get_cVATValuesSubmitted(9);
+                    companyVatReturns.Box1 = vatReturns.get_cVATValuesSubmitted(1);
+                    companyVatReturns.Box2 = vatReturns.get_cVATValuesSubmitted(2);
+                    companyVatReturns.Box3 = vatReturns.get_cVATValuesSubmitted(3);
+                    companyVatReturns.Box4 = vatReturns.get_cVATValuesSubmitted(4);
+                    companyVatReturns.Box5 = vatReturns.get_cVATValuesSubmitted(5);
+                    companyVatReturns.Box6 = vatReturns.get_cVATValuesSubmitted(6);
+                    companyVatReturns.Box7 = vatReturns.get_cVATValuesSubmitted(7);
+                    companyVatReturns.Box8 = vatReturns.get_cVATValuesSubmitted(8);
+                    companyVatReturns.Box9 = vatReturns.get_cVATValuesSubmitted(9);
 
                     break;
                 }
             }
             finally
             {
-                vatRates.Close();
+                vatReturns.Close();
             }
 
             // When no record matches, an empty box set comes back rather than null.
