@@ -24,13 +24,13 @@ namespace LanreMex.X3.configurator
             // Liste des codages disponibles
             System.Text.Encoding.GetEncodings();
 
-            string documentsFolder = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData);
+            string appDataFolder = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData);
             string pathString = @"\Sage\Safe X3 Client\V1\";
             this.isExist = false;
 
 
             // combine the base folder with your additional stuff 
-            this.folderX3 = documentsFolder + pathString;
+            this.folderX3 = appDataFolder + pathString;
             if (System.IO.File.Exists(this.folderX3 + this.confFile))
             {
                 this.isExist = true;
