@@ -144,11 +144,11 @@ namespace LanreMex.X3.framework
                     // already returned, but the CPY key is gone after the first extra read.
                     ServiceWeb.CleesParam.Clear();
                     ServiceWeb.CleesParam.Add(new CAdxParamKeyValue() { key = "VATENTNUM", value = (string)_list.VATENTNUM });
-                    var _ison = ServiceWeb.ReadResult("MTDVFE");
+                    var _entry = ServiceWeb.ReadResult("MTDVFE");
 
-                    if (_ison  != null)
+                    if (_entry  != null)
                     {
-                        state = _ison.VFE0_1.STA;            
+                        state = _entry.VFE0_1.STA;            
                     }
                 }
                 bool asSubmit = false;
