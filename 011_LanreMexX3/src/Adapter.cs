@@ -99,8 +99,7 @@ namespace LanreMex.X3
 
         public CompanyVATReturnBoxes GetCompanyVATReturn(AvailableCompany availableCompany, VATPeriod vatPeriod)
         {
-            CompanyVATReturnBoxes companyVATReturnBoxesSage = CreateVATReturn(availableCompany, vatPeriod);
-            return companyVATReturnBoxesSage;
+            return CreateVATReturn(availableCompany, vatPeriod);
 
         }
 
