@@ -108,7 +108,7 @@ Public MustInherit Class BtrieveTable(Of R As {BtrieveRecord, New})
     ''' <summary>Closes the file; a table that is not open gives False (status 3).</summary>
     Public Function Close() As Boolean
         If Not mOpen Then
-            mStatus = 3
+            mStatus = Btrv.FileNotOpen
             Return False
         End If
         mOpen = False
@@ -208,7 +208,7 @@ Public MustInherit Class BtrieveTable(Of R As {BtrieveRecord, New})
     Public Function Zap() As Boolean
         Do
             Dim status As Short = Btr(btrOp.GetFirst, New Byte(Buf.RecordLength - 1) {}, New Byte(KeyLength(0) - 1) {}, 0)
-            If status = 9 Then Exit Do
+            If status = Btrv.EndOfFile Then Exit Do
             If status <> 0 Then Return Check(status, "zap")
             If Not Delete() Then Return False
         Loop
@@ -223,7 +223,7 @@ Public MustInherit Class BtrieveTable(Of R As {BtrieveRecord, New})
         Do
             Dim data(Buf.RecordLength - 1) As Byte
             Dim status As Short = Btr(op, data, New Byte(KeyLength(0) - 1) {}, 0)
-            If status = 9 Then Exit Do
+            If status = Btrv.EndOfFile Then Exit Do
             If status <> 0 Then Return Check(status, "reindex")
             records.Add(data)
             op = btrOp.GetNext
