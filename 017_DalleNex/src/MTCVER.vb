@@ -83,7 +83,7 @@ Public Class MTCVER
 		' True only when the file layer's record length equals the layout length BtrLen. A
 		' mismatch means these fields do not line up with the file's bytes, so check this
 		' after Open.
-		Return CBool((BTI.Length = Btv.BtrLen))
+		Return (BTI.Length = Btv.BtrLen)
 
 	End Function
 
@@ -94,7 +94,7 @@ Public Class MTCVER
 		Dim intLastStatusCode As Integer
 		'Return the last status code from the File I/O layer
 		intLastStatusCode = BTI.GetLastError()
-		Return CInt(intLastStatusCode)
+		Return intLastStatusCode
 
 	End Function
 
@@ -104,7 +104,7 @@ Public Class MTCVER
 		Dim NewMe As New MTCVER
 
 		NewMe.Btv._DataBuffer.CopyFrom(Btv._DataBuffer)
-		Return CType(NewMe, IMTCVER)
+		Return NewMe
 
 	End Function
 	Public Function CRC() As Integer Implements IMTCVER.CRC
@@ -137,7 +137,7 @@ Public Class MTCVER
 	End Function
 
 	Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As btrOpen = btrOpen.Normal, Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTCVER.Open
-		BTI.Open(DataPath, CStr(FileName), OpenMode, TrxID)
+		BTI.Open(DataPath, FileName, OpenMode, TrxID)
 
 	End Function
 

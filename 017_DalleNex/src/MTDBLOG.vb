@@ -96,7 +96,7 @@ Public Class MTDBLOG
 	''' mismatch means these fields do not line up with the file's bytes.
 	''' </summary>
 	Public Function RecordLengthIsValid() As Boolean Implements IMTDBLOG.RecordLengthIsValid
-		Return CBool((BTI.Length = Btv.BtrLen))
+		Return (BTI.Length = Btv.BtrLen)
 
 	End Function
 
@@ -107,7 +107,7 @@ Public Class MTDBLOG
 		Dim intLastStatusCode As Integer
 		'Return the last status code from the File I/O layer
 		intLastStatusCode = BTI.GetLastError()
-		Return CInt(intLastStatusCode)
+		Return intLastStatusCode
 
 	End Function
 
@@ -117,7 +117,7 @@ Public Class MTDBLOG
 		Dim NewMe As New MTDBLOG
 
 		NewMe.Btv._DataBuffer.CopyFrom(Btv._DataBuffer)
-		Return CType(NewMe, IMTDBLOG)
+		Return NewMe
 
 	End Function
 	Public Function CRC() As Integer Implements IMTDBLOG.CRC
@@ -150,7 +150,7 @@ Public Class MTDBLOG
 	End Function
 
 	Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As btrOpen = btrOpen.Normal, Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTDBLOG.Open
-		BTI.Open(DataPath, CStr(FileName), OpenMode, TrxID)
+		BTI.Open(DataPath, FileName, OpenMode, TrxID)
 
 	End Function
 

@@ -52,7 +52,7 @@ Public Class MTNETTST
 	''' mismatch means these fields do not line up with the file's bytes.
 	''' </summary>
 	Public Function RecordLengthIsValid() As Boolean Implements IMTNETTST.RecordLengthIsValid
-		Return CBool((BTI.Length = Btv.BtrLen))
+		Return (BTI.Length = Btv.BtrLen)
 
 	End Function
 
@@ -63,7 +63,7 @@ Public Class MTNETTST
 		Dim intLastStatusCode As Integer
 		'Return the last status code from the File I/O layer
 		intLastStatusCode = BTI.GetLastError()
-		Return CInt(intLastStatusCode)
+		Return intLastStatusCode
 
 	End Function
 
@@ -74,7 +74,7 @@ Public Class MTNETTST
 		Dim NewMe As New MTNETTST
 
 		NewMe.Btv._DataBuffer.CopyFrom(Btv._DataBuffer)
-		Return CType(NewMe, IMTNETTST)
+		Return NewMe
 
 	End Function
 	Public Function CRC() As Integer Implements IMTNETTST.CRC
@@ -107,7 +107,7 @@ Public Class MTNETTST
 	End Function
 
 	Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As btrOpen = btrOpen.Normal, Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTNETTST.Open
-		BTI.Open(DataPath, CStr(FileName), OpenMode, TrxID)
+		BTI.Open(DataPath, FileName, OpenMode, TrxID)
 
 	End Function
 

@@ -97,7 +97,7 @@ Public Class MTW036
 	''' mismatch means these fields do not line up with the file's bytes.
 	''' </summary>
 	Public Function RecordLengthIsValid() As Boolean Implements IMTW036.RecordLengthIsValid
-		Return CBool((BTI.Length = Btv.BtrLen))
+		Return (BTI.Length = Btv.BtrLen)
 
 	End Function
 
@@ -108,7 +108,7 @@ Public Class MTW036
 		Dim intLastStatusCode As Integer
 		'Return the last status code from the File I/O layer
 		intLastStatusCode = BTI.GetLastError()
-		Return CInt(intLastStatusCode)
+		Return intLastStatusCode
 
 	End Function
 
@@ -118,7 +118,7 @@ Public Class MTW036
 		Dim NewMe As New MTW036
 
 		NewMe.Btv._DataBuffer.CopyFrom(Btv._DataBuffer)
-		Return CType(NewMe, IMTW036)
+		Return NewMe
 
 	End Function
 	Public Function CRC() As Integer Implements IMTW036.CRC
@@ -151,7 +151,7 @@ Public Class MTW036
 	End Function
 
 	Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As btrOpen = btrOpen.Normal, Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTW036.Open
-		BTI.Open(DataPath, CStr(FileName), OpenMode, TrxID)
+		BTI.Open(DataPath, FileName, OpenMode, TrxID)
 
 	End Function
 

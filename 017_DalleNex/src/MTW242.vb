@@ -71,7 +71,7 @@ Public Class MTW242
 	''' mismatch means these fields do not line up with the file's bytes.
 	''' </summary>
 	Public Function RecordLengthIsValid() As Boolean Implements IMTW242.RecordLengthIsValid
-		Return CBool((BTI.Length = Btv.BtrLen))
+		Return (BTI.Length = Btv.BtrLen)
 
 	End Function
 
@@ -82,7 +82,7 @@ Public Class MTW242
 		Dim intLastStatusCode As Integer
 		'Return the last status code from the File I/O layer
 		intLastStatusCode = BTI.GetLastError()
-		Return CInt(intLastStatusCode)
+		Return intLastStatusCode
 
 	End Function
 
@@ -92,7 +92,7 @@ Public Class MTW242
 		Dim NewMe As New MTW242
 
 		NewMe.Btv._DataBuffer.CopyFrom(Btv._DataBuffer)
-		Return CType(NewMe, IMTW242)
+		Return NewMe
 
 	End Function
 	Public Function CRC() As Integer Implements IMTW242.CRC
@@ -125,7 +125,7 @@ Public Class MTW242
 	End Function
 
 	Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As btrOpen = btrOpen.Normal, Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTW242.Open
-		BTI.Open(DataPath, CStr(FileName), OpenMode, TrxID)
+		BTI.Open(DataPath, FileName, OpenMode, TrxID)
 
 	End Function
 

@@ -113,7 +113,7 @@ Public Class MTW441
 	''' mismatch means these fields do not line up with the file's bytes.
 	''' </summary>
 	Public Function RecordLengthIsValid() As Boolean Implements IMTW441.RecordLengthIsValid
-		Return CBool((BTI.Length = Btv.BtrLen))
+		Return (BTI.Length = Btv.BtrLen)
 
 	End Function
 
@@ -124,7 +124,7 @@ Public Class MTW441
 		Dim intLastStatusCode As Integer
 		'Return the last status code from the File I/O layer
 		intLastStatusCode = BTI.GetLastError()
-		Return CInt(intLastStatusCode)
+		Return intLastStatusCode
 
 	End Function
 
@@ -134,7 +134,7 @@ Public Class MTW441
 		Dim NewMe As New MTW441
 
 		NewMe.Btv._DataBuffer.CopyFrom(Btv._DataBuffer)
-		Return CType(NewMe, IMTW441)
+		Return NewMe
 
 	End Function
 	Public Function CRC() As Integer Implements IMTW441.CRC
@@ -167,7 +167,7 @@ Public Class MTW441
 	End Function
 
 	Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As btrOpen = btrOpen.Normal, Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTW441.Open
-		BTI.Open(DataPath, CStr(FileName), OpenMode, TrxID)
+		BTI.Open(DataPath, FileName, OpenMode, TrxID)
 
 	End Function
 
