@@ -410,7 +410,6 @@ Public Class MTW541
     End Function
 
     ''' <summary>
-    ''' This is not part of IMTW541, so only callers holding the concrete class can reach it.
     ''' Table may be Me but must not be Nothing, because its mRecord is read first.
     ''' </summary>
     Public Function InsertFromSimilarTable(ByVal Table As MTW541) As Boolean Implements IMTW541.InsertFromSimilarTable
