@@ -148,8 +148,7 @@ namespace LanreMex.DRANOVAN
             if (!TryParseVersion(dataVersion, out var version))
                 return new VersionNumberCheckResult(
                     VersionNumberCheckResult.ValidType.UnableToReadVersionNumber);
-            return new VersionNumberCheckResult(
-                                TryParseVersion(Adapter.MinimumDataVersion, out var minimum) && version >= minimum
+            return new VersionNumberCheckResult(version >= Version.Parse(Adapter.MinimumDataVersion)
                                 ? VersionNumberCheckResult.ValidType.Valid
                                 : VersionNumberCheckResult.ValidType.VersionNumberTooLow);
         }
