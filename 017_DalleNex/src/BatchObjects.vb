@@ -104,7 +104,7 @@ Public Function ReIndex() As Boolean Implements IMTAPCRST.ReIndex
 End Function
 
 Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As btrOpen = btrOpen.Normal, Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTAPCRST.Open
-    oBtr.Open(DataPath, FileName, OpenMode, TrxID)
+    Open = oBtr.Open(DataPath, FileName, OpenMode, TrxID)
 End Function
 
 Public Function Close() As Boolean Implements IMTAPCRST.Close
@@ -325,7 +325,7 @@ Public Function ReIndex() As Boolean Implements IMTAPCSTS.ReIndex
 End Function
 
 Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As btrOpen = btrOpen.Normal, Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTAPCSTS.Open
-    oBtr.Open(DataPath, FileName, OpenMode, TrxID)
+    Open = oBtr.Open(DataPath, FileName, OpenMode, TrxID)
 End Function
 
 Public Function Close() As Boolean Implements IMTAPCSTS.Close
@@ -678,7 +678,7 @@ Public Function ReIndex() As Boolean Implements IMTAPCTRN.ReIndex
 End Function
 
 Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As btrOpen = btrOpen.Normal, Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTAPCTRN.Open
-    oBtr.Open(DataPath, FileName, OpenMode, TrxID)
+    Open = oBtr.Open(DataPath, FileName, OpenMode, TrxID)
 End Function
 
 Public Function Close() As Boolean Implements IMTAPCTRN.Close
@@ -1059,7 +1059,7 @@ Public Function ReIndex() As Boolean Implements IMTAPDEL.ReIndex
 End Function
 
 Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As btrOpen = btrOpen.Normal, Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTAPDEL.Open
-    oBtr.Open(DataPath, FileName, OpenMode, TrxID)
+    Open = oBtr.Open(DataPath, FileName, OpenMode, TrxID)
 End Function
 
 Public Function Close() As Boolean Implements IMTAPDEL.Close
@@ -1275,7 +1275,7 @@ Public Function ReIndex() As Boolean Implements IMTAPLTOP.ReIndex
 End Function
 
 Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As btrOpen = btrOpen.Normal, Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTAPLTOP.Open
-    oBtr.Open(DataPath, FileName, OpenMode, TrxID)
+    Open = oBtr.Open(DataPath, FileName, OpenMode, TrxID)
 End Function
 
 Public Function Close() As Boolean Implements IMTAPLTOP.Close
