@@ -759,7 +759,7 @@ Class ErrorInfo
     End Function
 
     Protected Shared Function CreateArgumentException(ByVal paramName As String, ByVal value As Integer) As ArgumentException
-        Return New ArgumentException(paramName, paramName + "_" + value.ToString() + "_")
+        Return New ArgumentException(paramName + "_" + value.ToString() + "_", paramName)
     End Function
 
 End Class
