@@ -335,7 +335,7 @@ Public Class MTABANK
                         Optional ByVal FileName As String = "",
                         Optional ByVal OpenMode As DRANOVANConstants.btrOpen = btrOpen.Normal,
                         Optional ByVal TrxID As DRANOVANConstants.eTrxIDs = DRANOVANConstants.eTrxIDs.eTrxNone) As Boolean Implements IMTABANK.Open
-        _mtabank.Open(DataPath, FileName, OpenMode, TrxID)
+        Return _mtabank.Open(DataPath, FileName, OpenMode, TrxID)
 
     End Function
 
