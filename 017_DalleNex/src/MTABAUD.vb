@@ -272,7 +272,7 @@ Public Class MTABAUD
                         Optional ByVal FileName As String = "",
                         Optional ByVal OpenMode As DRANOVANConstants.btrOpen = btrOpen.Normal,
                         Optional ByVal TrxID As DRANOVANConstants.eTrxIDs = DRANOVANConstants.eTrxIDs.eTrxNone) As Boolean Implements IMTABAUD.Open
-        _mtabaud.Open(DataPath, FileName, OpenMode, TrxID)
+        Return _mtabaud.Open(DataPath, FileName, OpenMode, TrxID)
 
     End Function
 
