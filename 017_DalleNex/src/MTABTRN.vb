@@ -156,7 +156,7 @@ Public Class MTABTRN
                         Optional ByVal FileName As String = "",
                         Optional ByVal OpenMode As DRANOVANConstants.btrOpen = btrOpen.Normal,
                         Optional ByVal TrxID As DRANOVANConstants.eTrxIDs = DRANOVANConstants.eTrxIDs.eTrxNone) As Boolean Implements IMTABTRN.Open
-        _mtabtrn.Open(DataPath, FileName, OpenMode, TrxID)
+        Return _mtabtrn.Open(DataPath, FileName, OpenMode, TrxID)
 
     End Function
 
