@@ -155,7 +155,7 @@ Public Class MTABUD
                         Optional ByVal FileName As String = "",
                         Optional ByVal OpenMode As DRANOVANConstants.btrOpen = btrOpen.Normal,
                         Optional ByVal TrxID As DRANOVANConstants.eTrxIDs = DRANOVANConstants.eTrxIDs.eTrxNone) As Boolean Implements IMTABUD.Open
-        _mtabud.Open(DataPath, FileName, OpenMode, TrxID)
+        Return _mtabud.Open(DataPath, FileName, OpenMode, TrxID)
 
     End Function
 
