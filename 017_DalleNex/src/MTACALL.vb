@@ -221,7 +221,7 @@ Public Class MTACALL
                         Optional ByVal FileName As String = "",
                         Optional ByVal OpenMode As DRANOVANConstants.btrOpen = btrOpen.Normal,
                         Optional ByVal TrxID As DRANOVANConstants.eTrxIDs = DRANOVANConstants.eTrxIDs.eTrxNone) As Boolean Implements IMTACALL.Open
-        _mtacall.Open(DataPath, FileName, OpenMode, TrxID)
+        Return _mtacall.Open(DataPath, FileName, OpenMode, TrxID)
 
     End Function
 
