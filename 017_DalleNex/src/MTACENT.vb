@@ -4111,7 +4111,7 @@ Public Class MTACENT
                         Optional ByVal OpenMode As btrOpen = btrOpen.Normal, _
                             Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTACENT.Open
         Dim x As Boolean
-        _BtrieveFile.Open(DataPath, FileName, OpenMode, TrxID)
+        x = _BtrieveFile.Open(DataPath, FileName, OpenMode, TrxID)
         Return x
     End Function
 
