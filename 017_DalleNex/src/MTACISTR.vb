@@ -118,7 +118,7 @@ Public Class MTACISTR
                          Optional ByVal FileName As String = "", _
                          Optional ByVal OpenMode As btrOpen = btrOpen.Normal, _
                          Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTACISTR.Open
-        da.Open(DataPath, FileName, OpenMode, TrxID)
+        Return da.Open(DataPath, FileName, OpenMode, TrxID)
     End Function
 
     Public Function Close() As Boolean Implements IMTACISTR.Close
