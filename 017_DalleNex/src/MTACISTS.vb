@@ -156,7 +156,7 @@ Public Class MTACISTS
         Implements IMTACISTS.Open
         ' All four arguments are forwarded unchanged. By default the file opens in Normal mode
         ' with no transaction ID.
-        Call oBtrieveFile.Open(DataPath, FileName, OpenMode, TrxID)
+        Return oBtrieveFile.Open(DataPath, FileName, OpenMode, TrxID)
     End Function
 
     ''' <summary>Close the data file.</summary>
