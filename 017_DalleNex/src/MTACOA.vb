@@ -301,7 +301,7 @@ Public Class MTACOA
         Implements IMTACOA.Open
         ' All four arguments are forwarded unchanged. The defaults are Normal mode and no
         ' transaction ID.
-        Call oBtrieveFile.Open(DataPath, FileName, OpenMode, TrxID)
+        Return oBtrieveFile.Open(DataPath, FileName, OpenMode, TrxID)
     End Function
 
     ''' <summary>Close the data file.</summary>
