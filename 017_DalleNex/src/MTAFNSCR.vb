@@ -237,7 +237,7 @@ Public Class MTAFNSCR
 
     Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As btrOpen = btrOpen.Normal, Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTAFNSCR.Open
         Dim mReturnValue As Boolean
-        mvarBusObj.Open(DataPath, FileName, OpenMode, TrxID)
+        mReturnValue = mvarBusObj.Open(DataPath, FileName, OpenMode, TrxID)
         Return mReturnValue
     End Function
 
