@@ -186,7 +186,7 @@ Public Class MTAPCRES
     End Function
 
     Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As DalleNex.btrOpen = btrOpen.Normal, Optional ByVal TrxID As DalleNex.eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements DalleNex.IMTAPCRES.Open
-        moParent.Open(DataPath, FileName, OpenMode, TrxID)
+        Open = moParent.Open(DataPath, FileName, OpenMode, TrxID)
     End Function
 
     Public Function Close() As Boolean Implements DalleNex.IMTAPCRES.Close
