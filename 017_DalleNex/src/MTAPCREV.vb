@@ -109,7 +109,7 @@ Public Class MTAPCREV
     ''' Forwards all four arguments unchanged. moDAO is not re-fetched.
     ''' </summary>
     Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As DalleNex.btrOpen = btrOpen.Normal, Optional ByVal TrxID As DalleNex.eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements DalleNex.IMTAPCREV.Open
-        moParent.Open(DataPath, FileName, OpenMode, TrxID)
+        Open = moParent.Open(DataPath, FileName, OpenMode, TrxID)
     End Function
 
     Public Function Close() As Boolean Implements DalleNex.IMTAPCREV.Close
