@@ -454,7 +454,7 @@ Public Class MTAPMT
 	
 	Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As btrOpen = btrOpen.Normal, Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTAPMT.Open
 		
-		_MTAPMT.Open(DataPath, FileName, OpenMode, TrxID)
+		Open = _MTAPMT.Open(DataPath, FileName, OpenMode, TrxID)
 		
 	End Function
 	
