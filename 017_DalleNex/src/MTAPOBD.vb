@@ -557,7 +557,7 @@ Public Class MTAPOBD
 	
 	Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As btrOpen = btrOpen.Normal, Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTAPOBD.Open
 		
-		_MTAPOBD.Open(DataPath, FileName, OpenMode, TrxID)
+		Open = _MTAPOBD.Open(DataPath, FileName, OpenMode, TrxID)
 		
 	End Function
 	
