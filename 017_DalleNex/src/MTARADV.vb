@@ -312,7 +312,7 @@ Public Class MTARADV
                         Optional ByVal OpenMode As btrOpen = btrOpen.Normal, _
                         Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTARADV.Open
 
-        Call Manager.Open(DataPath, FileName, OpenMode, TrxID)
+        Open = Manager.Open(DataPath, FileName, OpenMode, TrxID)
     End Function
 
     Public Function Close() As Boolean Implements IMTARADV.Close
