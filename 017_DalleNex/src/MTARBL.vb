@@ -194,7 +194,7 @@ Public Class MTARBL
                         Optional ByVal OpenMode As btrOpen = btrOpen.Normal, _
                         Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTARBL.Open
 
-        Call Manager.Open(DataPath, FileName, OpenMode, TrxID)
+        Open = Manager.Open(DataPath, FileName, OpenMode, TrxID)
     End Function
 
     Public Function Close() As Boolean Implements IMTARBL.Close
