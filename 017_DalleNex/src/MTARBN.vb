@@ -114,7 +114,7 @@ Public Class MTARBN
                         Optional ByVal OpenMode As btrOpen = btrOpen.Normal, _
                         Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTARBN.Open
 
-        Call Manager.Open(DataPath, FileName, OpenMode, TrxID)
+        Open = Manager.Open(DataPath, FileName, OpenMode, TrxID)
     End Function
 
     Public Function Close() As Boolean Implements IMTARBN.Close
