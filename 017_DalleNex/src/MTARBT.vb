@@ -298,7 +298,7 @@ Public Class MTARBT
                         Optional ByVal OpenMode As btrOpen = btrOpen.Normal, _
                         Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTARBT.Open
 
-        Call Manager.Open(DataPath, FileName, OpenMode, TrxID)
+        Open = Manager.Open(DataPath, FileName, OpenMode, TrxID)
     End Function
 
     Public Function Close() As Boolean Implements IMTARBT.Close
