@@ -117,7 +117,7 @@ Public Class MTARCAL
                         Optional ByVal OpenMode As btrOpen = btrOpen.Normal, _
                         Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTARCAL.Open
 
-        Call Manager.Open(DataPath, FileName, OpenMode, TrxID)
+        Open = Manager.Open(DataPath, FileName, OpenMode, TrxID)
     End Function
 
     Public Function Close() As Boolean Implements IMTARCAL.Close
