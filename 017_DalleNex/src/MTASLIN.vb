@@ -491,7 +491,7 @@ Public Class MTASLIN
     End Function
 
     Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As btrOpen = btrOpen.Normal, Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTASLIN.Open
-        Call obTrx.Open(DataPath, FileName, OpenMode, TrxID)
+        Return obTrx.Open(DataPath, FileName, OpenMode, TrxID)
     End Function
 
     Public Function Close() As Boolean Implements IMTASLIN.Close
