@@ -303,7 +303,7 @@ Public Class MTASLSP
     End Function
 
     Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As btrOpen = btrOpen.Normal, Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTASLSP.Open
-        Call obTrx.Open(DataPath, FileName, OpenMode, TrxID)
+        Return obTrx.Open(DataPath, FileName, OpenMode, TrxID)
     End Function
 
     Public Function Close() As Boolean Implements IMTASLSP.Close
