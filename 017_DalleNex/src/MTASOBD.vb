@@ -394,7 +394,7 @@ Public Class MTASOBD
    ''' <param name="FileName">Filename to be used to access the database file.</param>
    ''' <param name="OpenMode">Operational Mode which allows for Normal read/write (pass Nothing as OpenMode) or ReadOnly (pass Read as OpenMode) or Exclusive.</param>
    Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As btrOpen = btrOpen.Normal, Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTASOBD.Open
-      mTBModule.Open(DataPath, FileName, OpenMode, TrxID)
+      Return mTBModule.Open(DataPath, FileName, OpenMode, TrxID)
    End Function
 
    ''' <summary>
