@@ -1075,7 +1075,7 @@ Implements IMTASOHD
 
 #Region "Open/Close"
     Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As btrOpen = btrOpen.Normal, Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTASOHD.Open
-        DataTable1_Renamed.Open(DataPath, FileName, OpenMode, TrxID)
+        Open = DataTable1_Renamed.Open(DataPath, FileName, OpenMode, TrxID)
     End Function
 
     Public Function Close() As Boolean Implements IMTASOHD.Close
