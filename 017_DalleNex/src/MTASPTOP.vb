@@ -161,7 +161,7 @@ Implements IMTASPTOP
 
 #Region "Open/Close"
     Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As btrOpen = btrOpen.Normal, Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTASPTOP.Open
-        DataTable1_Renamed.Open(DataPath, FileName, OpenMode, TrxID)
+        Open = DataTable1_Renamed.Open(DataPath, FileName, OpenMode, TrxID)
     End Function
 
     Public Function Close() As Boolean Implements IMTASPTOP.Close
