@@ -89,8 +89,7 @@ Public Class MTAV201
     End Function
 
     Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As btrOpen = btrOpen.Normal, Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTAV201.Open
-        Call moTb.Open(DataPath, FileName, OpenMode, TrxID)
-        Return Nothing
+        Return moTb.Open(DataPath, FileName, OpenMode, TrxID)
     End Function
 
     Public Function Close() As Boolean Implements IMTAV201.Close
