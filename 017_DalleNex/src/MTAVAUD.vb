@@ -125,7 +125,7 @@ Public Class MTAVAUD
     Optional ByVal OpenMode As btrOpen = btrOpen.Normal, _
     Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTAVAUD.Open
 
-        Me.mFile.Open(DataPath, FileName, OpenMode, TrxID)
+        Open = Me.mFile.Open(DataPath, FileName, OpenMode, TrxID)
     End Function
     Public Function Close() As Boolean Implements IMTAVAUD.Close
         Close = Me.mFile.Close
