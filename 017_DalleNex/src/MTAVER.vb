@@ -280,7 +280,7 @@ Public Class MTAVER
     Optional ByVal OpenMode As btrOpen = btrOpen.Normal, _
     Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTAVER.Open
 
-        Me.mFile.Open(DataPath, FileName, OpenMode, TrxID)
+        Open = Me.mFile.Open(DataPath, FileName, OpenMode, TrxID)
     End Function
     Public Function Close() As Boolean Implements IMTAVER.Close
         Close = Me.mFile.Close
