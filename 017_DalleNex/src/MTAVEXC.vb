@@ -107,7 +107,7 @@ Public Class MTAVEXC
     Optional ByVal OpenMode As btrOpen = btrOpen.Normal, _
     Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTAVEXC.Open
 
-        Me.mFile.Open(DataPath, FileName, OpenMode, TrxID)
+        Open = Me.mFile.Open(DataPath, FileName, OpenMode, TrxID)
     End Function
     Public Function Close() As Boolean Implements IMTAVEXC.Close
         Close = Me.mFile.Close
