@@ -285,7 +285,7 @@ Public Class MTCCENT
     Optional ByVal OpenMode As btrOpen = btrOpen.Normal, _
     Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTCCENT.Open
 
-        Me.mFile.Open(DataPath, FileName, OpenMode, TrxID)
+        Open = Me.mFile.Open(DataPath, FileName, OpenMode, TrxID)
     End Function
     Public Function Close() As Boolean Implements IMTCCENT.Close
         Close = Me.mFile.Close
