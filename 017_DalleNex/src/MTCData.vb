@@ -304,7 +304,7 @@ Public Class MTCDATA
         ReIndex = _Handler.ReIndex
     End Function
     Public Function Open(ByVal DataPath As String, Optional FileName As String = "", Optional OpenMode As DalleNex.btrOpen = btrOpen.Normal, Optional TrxID As DalleNex.eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTCDATA.Open
-        _Handler.Open(DataPath, FileName, OpenMode, TrxID)
+        Return _Handler.Open(DataPath, FileName, OpenMode, TrxID)
     End Function
     Public Function Close() As Boolean Implements IMTCDATA.Close
         Return _Handler.Close()
@@ -550,7 +550,7 @@ Public Class MTCSLOG
         ReIndex = _Handler.ReIndex
     End Function
     Public Function Open(ByVal DataPath As String, Optional FileName As String = "", Optional OpenMode As DalleNex.btrOpen = btrOpen.Normal, Optional TrxID As DalleNex.eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTCSLOG.Open
-        _Handler.Open(DataPath, FileName, OpenMode, TrxID)
+        Return _Handler.Open(DataPath, FileName, OpenMode, TrxID)
     End Function
     Public Function Close() As Boolean Implements IMTCSLOG.Close
         Return _Handler.Close()
@@ -719,7 +719,7 @@ Public Class MTCSTAT
         ReIndex = _Handler.ReIndex
     End Function
     Public Function Open(ByVal DataPath As String, Optional FileName As String = "", Optional OpenMode As DalleNex.btrOpen = btrOpen.Normal, Optional TrxID As DalleNex.eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTCSTAT.Open
-        _Handler.Open(DataPath, FileName, OpenMode, TrxID)
+        Return _Handler.Open(DataPath, FileName, OpenMode, TrxID)
     End Function
     Public Function Close() As Boolean Implements IMTCSTAT.Close
         Return _Handler.Close()
@@ -881,7 +881,7 @@ Public Class MTCUACC
         ReIndex = _Handler.ReIndex
     End Function
     Public Function Open(ByVal DataPath As String, Optional FileName As String = "", Optional OpenMode As DalleNex.btrOpen = btrOpen.Normal, Optional TrxID As DalleNex.eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTCUACC.Open
-        _Handler.Open(DataPath, FileName, OpenMode, TrxID)
+        Return _Handler.Open(DataPath, FileName, OpenMode, TrxID)
     End Function
     Public Function Close() As Boolean Implements IMTCUACC.Close
         Return _Handler.Close()
@@ -1291,7 +1291,7 @@ Public Class MTCUPF
         ReIndex = _Handler.ReIndex
     End Function
     Public Function Open(ByVal DataPath As String, Optional FileName As String = "", Optional OpenMode As DalleNex.btrOpen = btrOpen.Normal, Optional TrxID As DalleNex.eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTCUPF.Open
-        _Handler.Open(DataPath, FileName, OpenMode, TrxID)
+        Return _Handler.Open(DataPath, FileName, OpenMode, TrxID)
     End Function
     Public Function Close() As Boolean Implements IMTCUPF.Close
         Return _Handler.Close()
