@@ -230,7 +230,7 @@ Public Class MTW541
     ''' also call ro, so the argument types alone decide which overload runs.
     ''' </summary>
     Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As DalleNex.btrOpen = btrOpen.Normal, Optional ByVal TrxID As DalleNex.eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTW541.Open
-        Me.mTable.ro(DataPath, FileName, OpenMode, TrxID)
+        Return(Me.mTable.ro(DataPath, FileName, OpenMode, TrxID))
     End Function
 
     Public Function Close() As Boolean Implements IMTW541.Close

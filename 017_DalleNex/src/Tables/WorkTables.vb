@@ -74,9 +74,9 @@ Public Class ak
         Buf = record
     End Sub
 
-    Public Sub ro(ByVal DataPath As String, ByVal FileName As String, ByVal OpenMode As btrOpen, ByVal TrxID As eTrxIDs)
-        Open(DataPath, FileName, OpenMode, TrxID)
-    End Sub
+    Public Function ro(ByVal DataPath As String, ByVal FileName As String, ByVal OpenMode As btrOpen, ByVal TrxID As eTrxIDs) As Boolean
+        Return Open(DataPath, FileName, OpenMode, TrxID)
+    End Function
 
 End Class
 
