@@ -112,7 +112,7 @@ Public Class MTW631
     ''' and types pick the overload.
     ''' </summary>
     Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As DalleNex.btrOpen = btrOpen.Normal, Optional ByVal TrxID As DalleNex.eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTW631.Open
-        Me.mTable.sl(DataPath, FileName, OpenMode, TrxID)
+        Return(Me.mTable.sl(DataPath, FileName, OpenMode, TrxID))
     End Function
 
     Public Function Close() As Boolean Implements IMTW631.Close

@@ -134,9 +134,9 @@ Public Class aw
         Buf = record
     End Sub
 
-    Public Sub sl(ByVal DataPath As String, ByVal FileName As String, ByVal OpenMode As btrOpen, ByVal TrxID As eTrxIDs)
-        Open(DataPath, FileName, OpenMode, TrxID)
-    End Sub
+    Public Function sl(ByVal DataPath As String, ByVal FileName As String, ByVal OpenMode As btrOpen, ByVal TrxID As eTrxIDs) As Boolean
+        Return Open(DataPath, FileName, OpenMode, TrxID)
+    End Function
 
 End Class
 
