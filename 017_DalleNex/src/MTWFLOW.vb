@@ -188,7 +188,7 @@ Public Class MTWFLOW
     ''' runs.
     ''' </summary>
     Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As DalleNex.btrOpen = btrOpen.Normal, Optional ByVal TrxID As DalleNex.eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTWFLOW.Open
-        Me.mTable.xh(DataPath, FileName, OpenMode, TrxID)
+        Return(Me.mTable.xh(DataPath, FileName, OpenMode, TrxID))
     End Function
 
     Public Function Close() As Boolean Implements IMTWFLOW.Close

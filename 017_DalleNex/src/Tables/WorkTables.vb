@@ -255,9 +255,9 @@ Public Class cz
         Buf = record
     End Sub
 
-    Public Sub xh(ByVal DataPath As String, ByVal FileName As String, ByVal OpenMode As btrOpen, ByVal TrxID As eTrxIDs)
-        Open(DataPath, FileName, OpenMode, TrxID)
-    End Sub
+    Public Function xh(ByVal DataPath As String, ByVal FileName As String, ByVal OpenMode As btrOpen, ByVal TrxID As eTrxIDs) As Boolean
+        Return Open(DataPath, FileName, OpenMode, TrxID)
+    End Function
 
 End Class
 
