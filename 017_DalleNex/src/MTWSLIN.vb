@@ -453,7 +453,7 @@ Public Class MTWSLIN
     ''' the overload.
     ''' </summary>
     Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As DalleNex.btrOpen = btrOpen.Normal, Optional ByVal TrxID As DalleNex.eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTWSLIN.Open
-        Me.mTable.ya(DataPath, FileName, OpenMode, TrxID)
+        Return(Me.mTable.ya(DataPath, FileName, OpenMode, TrxID))
     End Function
 
     Public Function Close() As Boolean Implements IMTWSLIN.Close

@@ -343,9 +343,9 @@ Public Class dc
         Buf = record
     End Sub
 
-    Public Sub ya(ByVal DataPath As String, ByVal FileName As String, ByVal OpenMode As btrOpen, ByVal TrxID As eTrxIDs)
-        Open(DataPath, FileName, OpenMode, TrxID)
-    End Sub
+    Public Function ya(ByVal DataPath As String, ByVal FileName As String, ByVal OpenMode As btrOpen, ByVal TrxID As eTrxIDs) As Boolean
+        Return Open(DataPath, FileName, OpenMode, TrxID)
+    End Function
 
 End Class
 
