@@ -565,7 +565,7 @@ Public Class MTWTRAD
 
         ' The parentheses pass DataPath as an expression, so even a ByRef parameter in Open cannot
         ' change the caller's variable.
-        m_BtrTable.Open((DataPath), FileName, OpenMode, TrxID)
+        Open = m_BtrTable.Open((DataPath), FileName, OpenMode, TrxID)
 
     End Function
 
