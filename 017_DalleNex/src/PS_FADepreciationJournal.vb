@@ -677,7 +677,7 @@ Public Class MTAFADSP
     Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", _
                          Optional ByVal OpenMode As btrOpen = btrOpen.Normal, _
                          Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTAFADSP.Open
-        boDb.btOpen(DataPath, FileName, OpenMode, TrxID)
+        Open = boDb.btOpen(DataPath, FileName, OpenMode, TrxID)
     End Function
 
     ''' <summary>
@@ -1176,7 +1176,7 @@ Public Class MTAFART
     Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", _
                          Optional ByVal OpenMode As btrOpen = btrOpen.Normal, _
                          Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTAFART.Open
-        boDb.btOpen(DataPath, FileName, OpenMode, TrxID)
+        Open = boDb.btOpen(DataPath, FileName, OpenMode, TrxID)
     End Function
 
     ''' <summary>
@@ -1594,7 +1594,7 @@ Public Class MTAFCAUD
     Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", _
                          Optional ByVal OpenMode As btrOpen = btrOpen.Normal, _
                          Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTAFCAUD.Open
-        boDb.btOpen(DataPath, FileName, OpenMode, TrxID)
+        Open = boDb.btOpen(DataPath, FileName, OpenMode, TrxID)
     End Function
 
     ''' <summary>
@@ -1989,7 +1989,7 @@ Public Class MTAFCINF
     Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", _
                          Optional ByVal OpenMode As btrOpen = btrOpen.Normal, _
                          Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTAFCINF.Open
-        boDb.btOpen(DataPath, FileName, OpenMode, TrxID)
+        Open = boDb.btOpen(DataPath, FileName, OpenMode, TrxID)
     End Function
 
     ''' <summary>
