@@ -142,7 +142,7 @@ Public Class MTAPART
     End Function
 
     Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As btrOpen = btrOpen.[Normal], Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTAPART.Open
-        mvBTI.Open(DataPath, FileName, OpenMode, TrxID)
+        Return mvBTI.Open(DataPath, FileName, OpenMode, TrxID)
     End Function
 
     Public Function Close() As Boolean Implements IMTAPART.Close
