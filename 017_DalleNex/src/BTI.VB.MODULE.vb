@@ -1193,7 +1193,7 @@ Public Class MTANAM
     ''' with no transaction.
     ''' </summary>
     Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As btrCoreDLL.btrOpen = btrCoreDLL.btrOpen.Normal, Optional ByVal TrxID As btrCoreDLL.eTrxIDs = btrCoreDLL.eTrxIDs.eTrxNone) As Boolean Implements IMTANAM.Open
-        engine.Open(DataPath, FileName, OpenMode, TrxID)
+        Open = engine.Open(DataPath, FileName, OpenMode, TrxID)
     End Function
     Public Function Close() As Boolean Implements IMTANAM.Close
         Close = engine.Close

@@ -125,7 +125,7 @@ Public Class MTACCAT
         ReIndex = engine.ReIndex()
     End Function
     Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As btrOpen = btrOpen.Normal, Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements DalleNex.IMTACCAT.Open
-        engine.Open(DataPath, FileName, OpenMode, TrxID)
+        Open = engine.Open(DataPath, FileName, OpenMode, TrxID)
     End Function
     Public Function Close() As Boolean Implements DalleNex.IMTACCAT.Close
         Close = engine.Close

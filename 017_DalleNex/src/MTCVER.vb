@@ -137,7 +137,7 @@ Public Class MTCVER
 	End Function
 
 	Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As btrOpen = btrOpen.Normal, Optional ByVal TrxID As eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTCVER.Open
-		BTI.Open(DataPath, FileName, OpenMode, TrxID)
+		Return BTI.Open(DataPath, FileName, OpenMode, TrxID)
 
 	End Function
 

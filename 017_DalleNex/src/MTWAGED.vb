@@ -126,7 +126,7 @@ Public Class MTWAGED
     ''' select the overload.
     ''' </summary>
     Public Function Open(ByVal DataPath As String, Optional ByVal FileName As String = "", Optional ByVal OpenMode As DalleNex.btrOpen = btrOpen.Normal, Optional ByVal TrxID As DalleNex.eTrxIDs = eTrxIDs.eTrxNone) As Boolean Implements IMTWAGED.Open
-        Me.mTable.wy(DataPath, FileName, OpenMode, TrxID)
+        Return(Me.mTable.wy(DataPath, FileName, OpenMode, TrxID))
     End Function
 
     Public Function Close() As Boolean Implements IMTWAGED.Close

@@ -190,9 +190,9 @@ Public Class cs
         Buf = record
     End Sub
 
-    Public Sub wy(ByVal DataPath As String, ByVal FileName As String, ByVal OpenMode As btrOpen, ByVal TrxID As eTrxIDs)
-        Open(DataPath, FileName, OpenMode, TrxID)
-    End Sub
+    Public Function wy(ByVal DataPath As String, ByVal FileName As String, ByVal OpenMode As btrOpen, ByVal TrxID As eTrxIDs) As Boolean
+        Return Open(DataPath, FileName, OpenMode, TrxID)
+    End Function
 
 End Class
 
