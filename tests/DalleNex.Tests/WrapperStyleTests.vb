@@ -103,7 +103,7 @@ Public Class WrapperStyleTests
                     Dim w As Object = Activator.CreateInstance(t)
                     Dim engine As Object = t.GetFields(BindingFlags.NonPublic Or BindingFlags.Instance).Select(Function(f) f.GetValue(w)).First(Function(v) v IsNot Nothing AndAlso v.GetType().GetMethod("Create") IsNot Nothing)
                     Assert.True(engine.Create(folder.Path))
-                    w.Open(folder.Path)
+                    Assert.True(w.Open(folder.Path))
                     Assert.True(w.Insert())
                     Assert.True(w.FindFirst())
                     Assert.Equal(1, w.Count)
