@@ -167,6 +167,21 @@ namespace LanreMex.X3.Tests
         }
 
         [Fact]
+        public void SavedContexts_UpdateAndDelete_ChangeTheContextsOwnLine_PastALineThatDoesNotParse()
+        {
+            SaveContexts("a line#with too few fields", ContextLine("ALPHA", 1), ContextLine("STANDIN", _server.Port));
+            var cnxCtx = new AdxCnxCtx();
+            Context alpha = cnxCtx.GetConfiguration("ALPHA");
+            alpha.comment = "edited";
+            Assert.True(cnxCtx.UpdateNewConf(alpha));
+            string[] lines = File.ReadAllLines(ContextFile, Encoding.Unicode);
+            Assert.Equal(new[] { "a line#with too few fields", alpha.CreateConfLine(), ContextLine("STANDIN", _server.Port) }, lines);
+
+            Assert.True(cnxCtx.DeleteLine(cnxCtx.GetConfiguration("STANDIN").LineNumber));
+            Assert.Equal(lines.Take(2), File.ReadAllLines(ContextFile, Encoding.Unicode));
+        }
+
+        [Fact]
         public void GetAvailableCompanies_RightPassword_ListsTheCompaniesOfTheLegislation()
         {
             var shown = new List<string>();

@@ -94,8 +94,8 @@ namespace LanreMex.X3.configurator
                 if (_context != null)
                 {
                     this.contexts.Add(_context);
-                    LineNumber++;
                 }
+                LineNumber++;
             }
             return this.contexts.OrderBy(p => p.Name).ToList();
         }

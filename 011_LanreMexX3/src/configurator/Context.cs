@@ -15,7 +15,7 @@ namespace LanreMex.X3.configurator
     /// </summary>
     public class Context
     {
-        // number of the context in the config file
+        // index of the context's line in the config file, counting every line
         public int LineNumber;
         public string Name;
         public string user;
